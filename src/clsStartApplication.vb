@@ -25,7 +25,7 @@ Public Class clsStartApplication
                 ' The logger is opened only by the instance that owns the mutex. A second instance
                 ' keeps its writers at Nothing, so its WriteLog calls write nothing.
                 clsLogger.getInstance.initialize()
-                Application.Run(New frmBPRMain())
+                Application.Run(If(Command() = "/admin", New frmMain(), CType(New frmBPRMain(), Form)))
             Else
                 MsgBox("アプリケーションは既に起動しています。", MsgBoxStyle.OkOnly, CG_DIALOG_TITLE_WARNING)
             End If

@@ -34,6 +34,18 @@ Public Class frmBPRMain
         Me.Top += e.Y - mousePoint.Y
     End Sub
 
+    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        '左ボタンが押された位置を記憶する
+        If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
+            mousePoint = New Point(e.X, e.Y)
+        End If
+    End Sub
+
+    Private Sub frmTest_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        'ドラッグを終了する
+        mousePoint = Point.Empty
+    End Sub
+
     Private Sub btnImportDistributionFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImportDistributionFile.Click
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         Try
