@@ -281,7 +281,7 @@ Public Class frmCreateDistributionFile
         Dim cg_ColDefinitions_newpath As String
 
         For Each cg_ColDefinition_path As String In cg_def_ColDefinitions
-            cg_ColDefinitions_newpath = Path.Combine(foopath, cg_ColDefinition_path.Substring(cg_ColDefinition_path.LastIndexOf("\") + 1))
+            cg_ColDefinitions_newpath = Path.Combine(foopath, Path.GetFileName(cg_ColDefinition_path))
             File.Copy(cg_ColDefinition_path, cg_ColDefinitions_newpath)
         Next
 
@@ -423,8 +423,8 @@ Public Class frmCreateDistributionFile
         Dim folderPath As String
         ' The folder is the text before the last separator, for example C:\out\dist.igb gives
         ' C:\out. Without a separator, the whole text is taken as a folder name.
-        If Not txtDistributionFile.Text.LastIndexOf(Path.DirectorySeparatorChar) = -1 Then
-            folderPath = txtDistributionFile.Text.Substring(0, (txtDistributionFile.Text.LastIndexOf(Path.DirectorySeparatorChar)))
+        If Not txtDistributionFile.Text.LastIndexOf("\"c) = -1 Then
+            folderPath = txtDistributionFile.Text.Substring(0, (txtDistributionFile.Text.LastIndexOf("\"c)))
         Else
             folderPath = txtDistributionFile.Text
         End If
