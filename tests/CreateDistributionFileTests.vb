@@ -67,4 +67,55 @@ Public Class CreateDistributionFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EachInputCheckRefusesWithItsMessage()
+        Dim folder As String = NewConfiguredAppFolder()
+        Dim sources As String = NewSources(folder)
+        Dim target As String = Windows(folder) & "\out.igb"
+        File.WriteAllText(Path.Combine(folder, "sources", "twice.ecf"), _
+            "[Subjects]" & vbCrLf & "Count=2" & vbCrLf & "0=Same" & vbCrLf & "1=Same" & vbCrLf & "[Same]" & vbCrLf & "Path=sub\a.sbj" & vbCrLf)
+        File.WriteAllText(Path.Combine(folder, "sources", "lost.ecf"), _
+            "[Subjects]" & vbCrLf & "Count=1" & vbCrLf & "0=Lost" & vbCrLf & "[Lost]" & vbCrLf & "Path=sub\lost.sbj" & vbCrLf)
+        Dim cases As New List(Of String())
+        cases.Add({target & "|", "", "", "配布ファイルのパスに無効な文字が含まれています。"})
+        cases.Add({Windows(folder) & "\missing\out.igb", "", "", "指定されたフォルダは存在しません。"})
+        cases.Add({Windows(folder) & "\.igb", "", "", "ファイル名が入力されていません。"})
+        cases.Add({"", "", "", "配布ファイルの作成場所を指定してください。"})
+        cases.Add({target, sources & "\none.ecf", "", "指定されたコレクションファイルは存在しません。"})
+        cases.Add({target, sources & "\report.igt", "", "指定されたファイルはコレクションファイルではありません。"})
+        cases.Add({target, "", sources & "\none.igt", "指定されたテンプレートファイルは存在しません。"})
+        cases.Add({target, "", sources & "\gallery.ecf", "指定されたファイルはテンプレートファイルではありません。"})
+        cases.Add({target, sources & "\twice.ecf", "", "配布ファイルに指定されたコレクションが同じ名称のサブジェクト（Same）を保持しています。"})
+        cases.Add({target, sources & "\lost.ecf", "", "コレクションファイルから参照されているファイル("})
+        Using form As New frmCreateDistributionFile()
+            form.Show()
+            For Each item As String() In cases
+                form.txtDistributionFile.Text = item(0)
+                form.txtGallery.Text = item(1)
+                form.txtTemplate.Text = item(2)
+                Dim messages As List(Of String) = Run(Sub() form.btnOK.PerformClick())
+                Assert.True(messages.Count = 1 AndAlso messages(0).StartsWith(item(3)), item(3) & " / " & String.Join("|", messages))
+                Assert.False(File.Exists(Path.Combine(folder, "out.igb")), item(3))
+            Next
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnExistingTargetIsOverwrittenOnlyWhenConfirmed()
+        Dim folder As String = NewConfiguredAppFolder()
+        Dim target As String = Path.Combine(folder, "out.igb")
+        File.WriteAllText(target, "old")
+        Using form As New frmCreateDistributionFile()
+            form.Show()
+            form.txtTemplate.Text = ""
+            form.txtGallery.Text = ""
+            form.txtDistributionFile.Text = Windows(target)
+            Assert.StartsWith("ファイルはすでに存在しています。", Run(Sub() form.btnOK.PerformClick(), p_button:="Cancel").Single())
+            Assert.Equal("old", File.ReadAllText(target))
+            Assert.Equal(2, Run(Sub() form.btnOK.PerformClick()).Count)
+        End Using
+        Assert.Contains("ConfigData/definition.mdb", Entries(target))
+    End Sub
+
 End Class
