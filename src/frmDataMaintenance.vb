@@ -244,8 +244,8 @@ Public Class frmDataMaintenance
             '初回描画ダイアログを表示
             If tvItemTree.TopNode Is Nothing = False Then
                 If tvItemTree.TopNode.Nodes.Count <> 0 Then
-                    If TypeOf tvItemTree.TopNode.Nodes.Item(1).Tag Is clsItem Then
-                        Call zDrawImage(tvItemTree.TopNode.Nodes.Item(1).Tag)
+                    If TypeOf tvItemTree.TopNode.Nodes.Item(0).Tag Is clsItem Then
+                        Call zDrawImage(tvItemTree.TopNode.Nodes.Item(0).Tag)
                     End If
                 End If
             End If

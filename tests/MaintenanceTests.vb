@@ -1,0 +1,69 @@
+Public Class MaintenanceTests
+
+    Private Function Node(ByVal p_form As frmDataMaintenance, ByVal p_key As String) As TreeNode
+        Return p_form.tvItemTree.Nodes.Find(p_key, True).Single()
+    End Function
+
+    Private Function Count(ByVal p_sql As String) As Integer
+        Dim rows As Integer = 0
+        Using reader = dbAccess.executeQuery(p_sql)
+            While reader.Read()
+                rows += 1
+            End While
+        End Using
+        Return rows
+    End Function
+
+    Private Sub OpenMenu(ByVal p_form As frmDataMaintenance, ByVal p_key As String)
+        p_form.tvItemTree.SelectedNode = Node(p_form, p_key)
+        p_form.ctxMenu.GetType().GetMethod("OnOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(p_form.ctxMenu, {New ComponentModel.CancelEventArgs()})
+    End Sub
+
+    <Fact>
+    Public Sub TreeFollowsPurposeDiagramTypeAndShapeAndReloadsWithF5()
+        NewConfiguredAppFolder()
+        Using form As New frmDataMaintenance()
+            form.Show()
+            Assert.Equal({"Diagram"}, form.tvItemTree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal({"拡張タブ1", "表題", "規程", "基本情報", "辞書"}, Node(form, "1").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal({"作成者", "作成日"}, Node(form, "1_3").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal(Drawing.Color.Blue, Node(form, "1_10").ForeColor)
+            form.ddlShape.SelectedValue = 2
+            Assert.Equal({"表題", "プロセス情報"}, Node(form, "2").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal(Drawing.Color.GreenYellow, Node(form, "2_1").ForeColor)
+            Assert.Empty(Run(Sub() form.ddlPurpose.SelectedValue = 2))
+            Assert.Equal({"表題"}, Node(form, "4").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            form.ddlPurpose.SelectedValue = 1
+            form.ddlDiagramType.SelectedValue = 2
+            Assert.Equal({"記述", "部署"}, Node(form, "6").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            dbAccess.ExecuteNonQuery("update item set dispname = '改名' where shapeid = 6 and id = 1")
+            form.tvItemTree.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(form.tvItemTree, {New KeyEventArgs(Keys.F5)})
+            Assert.Equal("改名", Node(form, "6_1").Text)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAnItemOrAPageRemovesItWithItsChildrenAndListRows()
+        NewConfiguredAppFolder()
+        Using form As New frmDataMaintenance()
+            form.Show()
+            OpenMenu(form, "1_12")
+            Assert.True(form.ctmDelete.Available)
+            Assert.StartsWith("「拡張コンボ」を削除しますか？", Run(Sub() form.ctmDelete.PerformClick()).Single())
+            Assert.Equal(0, Count("select * from item where shapeid = 1 and id = 12"))
+            Assert.Equal(0, Count("select * from itemlist where shapeid = 1 and itemid = 12"))
+            OpenMenu(form, "1_8")
+            Assert.StartsWith("「拡張タブ1」を削除すると下位の要素も削除されます。", Run(Sub() form.ctmDelete.PerformClick(), p_button:="Cancel").Single())
+            Assert.Equal(1, Count("select * from item where shapeid = 1 and id = 8"))
+            Run(Sub() form.ctmDelete.PerformClick())
+            Assert.Equal(0, Count("select * from item where shapeid = 1 and id between 8 and 16"))
+            Assert.Equal(0, Count("select * from itemlist where shapeid = 1 and itemid between 8 and 16"))
+            Assert.Empty(form.tvItemTree.Nodes.Find("1_10", True))
+            form.Close()
+        End Using
+    End Sub
+
+End Class
