@@ -498,7 +498,11 @@ Public Class frmDataDefinition
                         ' binding left it.
                         For tmp_idx = 0 To ddlType.Items.Count - 1
                             If CInt(ddlType.Items(tmp_idx)("ID")) = tmp_type Then
+                                ' The stored type is shown without the reset a user's type change makes, which
+                                ' would uncheck the input conditions just loaded.
+                                _eventFlg = False
                                 ddlType.SelectedIndex = tmp_idx
+                                _eventFlg = True
                                 Exit For
                             End If
                         Next

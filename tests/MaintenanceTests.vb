@@ -1,25 +1,5 @@
 Public Class MaintenanceTests
 
-    Private Function Node(ByVal p_form As frmDataMaintenance, ByVal p_key As String) As TreeNode
-        Return p_form.tvItemTree.Nodes.Find(p_key, True).Single()
-    End Function
-
-    Private Function Count(ByVal p_sql As String) As Integer
-        Dim rows As Integer = 0
-        Using reader = dbAccess.executeQuery(p_sql)
-            While reader.Read()
-                rows += 1
-            End While
-        End Using
-        Return rows
-    End Function
-
-    Private Sub OpenMenu(ByVal p_form As frmDataMaintenance, ByVal p_key As String)
-        p_form.tvItemTree.SelectedNode = Node(p_form, p_key)
-        p_form.ctxMenu.GetType().GetMethod("OnOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(p_form.ctxMenu, {New ComponentModel.CancelEventArgs()})
-    End Sub
-
     <Fact>
     Public Sub TreeFollowsPurposeDiagramTypeAndShapeAndReloadsWithF5()
         NewConfiguredAppFolder()

@@ -35,6 +35,7 @@ Friend Module Ui
     ''' </summary>
     Friend Function Run(ByVal p_action As Action, Optional ByVal p_answer As Action(Of Form) = Nothing, Optional ByVal p_button As String = "OK") As List(Of String)
         Dim messages As New List(Of String)
+        Dim failure As Exception = Nothing
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -45,7 +46,12 @@ Friend Module Ui
                                            messages.Add(MessageText(window))
                                            window.Controls.OfType(Of Button)().First(Function(b) b.Text = p_button).PerformClick()
                                        ElseIf p_answer IsNot Nothing Then
-                                           p_answer(window)
+                                           Try
+                                               p_answer(window)
+                                           Catch ex As Exception
+                                               failure = ex
+                                               window.Close()
+                                           End Try
                                        End If
                                    Next
                                End Sub
@@ -56,6 +62,7 @@ Friend Module Ui
             timer.Stop()
             timer.Dispose()
         End Try
+        If failure IsNot Nothing Then Throw New Exception("The window's answer failed.", failure)
         Return messages
     End Function
 
@@ -64,6 +71,37 @@ Friend Module Ui
             If field.FieldType Is GetType(String) AndAlso field.Name.Contains("text") Then Return CStr(field.GetValue(p_box))
         Next
         Return p_box.Text
+    End Function
+
+    Friend Function Node(ByVal p_form As frmDataMaintenance, ByVal p_key As String) As TreeNode
+        Return p_form.tvItemTree.Nodes.Find(p_key, True).Single()
+    End Function
+
+    Friend Function Count(ByVal p_sql As String) As Integer
+        Dim rows As Integer = 0
+        Using reader = dbAccess.executeQuery(p_sql)
+            While reader.Read()
+                rows += 1
+            End While
+        End Using
+        Return rows
+    End Function
+
+    Friend Sub OpenMenu(ByVal p_form As frmDataMaintenance, ByVal p_key As String)
+        p_form.tvItemTree.SelectedNode = Node(p_form, p_key)
+        p_form.ctxMenu.GetType().GetMethod("OnOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(p_form.ctxMenu, {New ComponentModel.CancelEventArgs()})
+    End Sub
+
+    ''' <summary>
+    ''' Answers the item definition dialog: fills it, then presses OK.
+    ''' </summary>
+    Friend Function Define(ByVal p_fill As Action(Of frmDataDefinition)) As Action(Of Form)
+        Return Sub(window As Form)
+                   Dim dialog As frmDataDefinition = DirectCast(window, frmDataDefinition)
+                   p_fill(dialog)
+                   dialog.btnOK.PerformClick()
+               End Sub
     End Function
 
 End Module
