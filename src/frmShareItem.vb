@@ -113,7 +113,7 @@ Public Class frmShareItem
             l_str_path = "/" & l_cls_parentItem.DispName & l_str_path
             If l_cls_parentItem.ParentItemID <> 0 Then
 
-                l_str_path = zGetPath(l_cls_parentItem) & l_str_path
+                l_str_path = zGetPath(New clsItem With {.ShapeID = l_cls_parentItem.ParentItemShapeID, .ID = l_cls_parentItem.ParentItemID}) & l_str_path
             Else
                 'parentID = 0 アイテムの場合は文書ノードを探してパス追加する
                 l_strSql = " select distinct dispname " & _

@@ -46,12 +46,15 @@ Friend Module Ui
                                            messages.Add(MessageText(window))
                                            window.Controls.OfType(Of Button)().First(Function(b) b.Text = p_button).PerformClick()
                                        ElseIf p_answer IsNot Nothing Then
-                                           Try
-                                               p_answer(window)
-                                           Catch ex As Exception
-                                               failure = ex
-                                               window.Close()
-                                           End Try
+                                           ' Posted, so this tick ends and the timer answers the windows the answer opens.
+                                           window.BeginInvoke(Sub()
+                                                                  Try
+                                                                      p_answer(window)
+                                                                  Catch ex As Exception
+                                                                      failure = ex
+                                                                      window.Close()
+                                                                  End Try
+                                                              End Sub)
                                        End If
                                    Next
                                End Sub

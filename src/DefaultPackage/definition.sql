@@ -60,6 +60,7 @@ INSERT INTO Item VALUES
   (4, 1, 1, 0, 0, 2, 'Title', '表題', 'Enable', '1', NULL, 50, 'bp_Title', 1, NULL, NULL, 10, 10, 200, 20, NULL),
   (5, 1, 1, 0, 0, 3, 'Risk', 'リスク', 'Enable', NULL, NULL, 20, 'bp_Risk', 1, NULL, NULL, 10, 10, 200, 60, NULL),
   (5, 2, 1, 0, 0, 6, 'Control', '統制', 'Enable', NULL, NULL, NULL, 'bp_Control', 2, NULL, NULL, 10, 80, 200, 20, NULL),
+  (5, 3, 1, 4, 1, 2, 'Title', '統制の表題', 'Enable', NULL, NULL, 50, 'bp_Title', 1, 5, 2, 15, 100, 180, 20, NULL),
   (6, 1, 1, 0, 0, 20, 'Description', '記述', 'Enable', NULL, NULL, 400, 'bp_Description', 1, NULL, NULL, 10, 10, 300, 100, NULL),
   (6, 2, 1, 0, 0, 19, 'Department', '部署', 'Enable', NULL, NULL, 20, 'bp_Department1', 2, NULL, NULL, 10, 120, 200, 20, NULL),
   (7, 1, 1, 0, 0, 2, 'Title', '端子の表題', 'Enable', NULL, NULL, 50, 'bp_Title', 1, NULL, NULL, 10, 10, 200, 20, NULL),
