@@ -49,4 +49,72 @@ Public Class DefinitionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EachDefinitionCheckRefusesWithItsMessage()
+        NewConfiguredAppFolder()
+        Dim valid As Action(Of frmDataDefinition) = Sub(d)
+                                                        For i As Integer = 0 To d.chlInputBox.Items.Count - 1
+                                                            d.chlInputBox.SetItemChecked(i, False)
+                                                        Next
+                                                        d.ddlType.SelectedValue = "10"
+                                                        d.txtInnerName.Text = "Checked"
+                                                        d.txtItemName.Text = "確認"
+                                                        d.txtDisplayOrder.Text = "1"
+                                                        d.txtLength.Text = "10"
+                                                        d.txtCustomData.Text = "bp_Checked"
+                                                        d.txtInputConditionFrom.Text = ""
+                                                        d.txtInputConditionTo.Text = ""
+                                                    End Sub
+        Dim cases As New List(Of Action(Of frmDataDefinition))
+        cases.Add(Sub(d) d.txtInnerName.Text = "")
+        cases.Add(Sub(d) d.txtDisplayOrder.Text = "x")
+        cases.Add(Sub(d) d.txtLength.Text = "0")
+        cases.Add(Sub(d)
+                      d.chlInputBox.SetItemChecked(5, True)
+                      d.txtInputConditionFrom.Text = "2020/2/30"
+                      d.txtInputConditionTo.Text = "2020/3/1"
+                  End Sub)
+        cases.Add(Sub(d)
+                      d.chlInputBox.SetItemChecked(4, True)
+                      d.txtInputConditionFrom.Text = "1"
+                      d.txtInputConditionTo.Text = "ten"
+                  End Sub)
+        cases.Add(Sub(d) d.txtCustomData.Text = "xp_Checked")
+        cases.Add(Sub(d) d.txtCustomData.Text = "bp_")
+        cases.Add(Sub(d) d.txtCustomData.Text = "bp_Title")
+        cases.Add(Sub(d) d.txtCustomData.Text = "bp_ShapeID")
+        cases.Add(Sub(d) d.ddlType.SelectedValue = "12")
+        Dim messages As List(Of String) = Nothing
+        Using form As New frmDataMaintenance()
+            form.Show()
+            OpenMenu(form, "1_9")
+            messages = Run(Sub() form.ctmNew.PerformClick(), Sub(window)
+                                                                   Dim d As frmDataDefinition = DirectCast(window, frmDataDefinition)
+                                                                   For Each breaking As Action(Of frmDataDefinition) In cases
+                                                                       valid(d)
+                                                                       breaking(d)
+                                                                       d.btnOK.PerformClick()
+                                                                   Next
+                                                                   valid(d)
+                                                                   d.chlInputBox.SetItemChecked(4, True)
+                                                                   d.chlInputBox.SetItemChecked(5, True)
+                                                                   Assert.False(d.chlInputBox.GetItemChecked(5))
+                                                                   d.btnCancel.PerformClick()
+                                                               End Sub)
+            form.Close()
+        End Using
+        Dim expected As String() = {"識別名の値が不正です。", "表示順の値が不正です。", "桁数の値が不正です。", _
+            "入力範囲の書式に不備があります。" & vbCrLf & "入力条件に日付を指定している場合は有効な年月日", _
+            "入力範囲の書式に不備があります。" & vbCrLf & "入力条件に数値入力エラー", _
+            "CustomDataには必ず「bp_」で始まる名称", "カスタムデータの名称に不備があります。" & vbCrLf & "拡張属性を追加する場合は必ずbp_xxxx", _
+            "カスタムデータの名称に不備があります。" & vbCrLf & "拡張属性を追加する場合は必ずbp_xxxx", _
+            "カスタムデータの名称が重複しています。", "カスタムデータ名「bp_ShapeID」はシステム定義", _
+            "1件以上の有効のデータリストを設定してください。", "入力必須およびデータ重複エラー以外は排他的な条件"}
+        Assert.Equal(expected.Length, messages.Count)
+        For i As Integer = 0 To expected.Length - 1
+            Assert.StartsWith(expected(i), messages(i))
+        Next
+        Assert.Equal(0, Count("select * from item where name = 'Checked'"))
+    End Sub
+
 End Class
