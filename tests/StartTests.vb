@@ -13,10 +13,103 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub MessageBoxesAreAnswered()
-        NewAppFolder()
-        Dim messages As List(Of String) = Run(Sub() MsgBox("hello", MsgBoxStyle.OkOnly, "t"))
-        Assert.Equal({"hello"}, messages)
+    Public Sub MainMenuDragsByItsEmptyAreaAndCloses()
+        NewConfiguredAppFolder()
+        Dim menu As New frmBPRMain()
+        menu.Show()
+        Dim left As Integer = menu.Left
+        Mouse(menu, "OnMouseDown", MouseButtons.Left, 10, 5)
+        Mouse(menu, "OnMouseMove", MouseButtons.Left, 14, 5)
+        Assert.Equal(left + 4, menu.Left)
+        Mouse(menu, "OnMouseUp", MouseButtons.Left, 14, 5)
+        Mouse(menu, "OnMouseMove", MouseButtons.Left, 30, 5)
+        Assert.Equal(left + 4, menu.Left)
+        menu.btnClose.PerformClick()
+        Assert.True(menu.IsDisposed)
+    End Sub
+
+    Private Sub Mouse(ByVal p_form As Form, ByVal p_event As String, ByVal p_button As MouseButtons, ByVal p_x As Integer, ByVal p_y As Integer)
+        GetType(Control).GetMethod(p_event, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(p_form, {New MouseEventArgs(p_button, 1, p_x, p_y, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program as the README does, with its application folder and lock file in
+    ''' p_folder.
+    ''' </summary>
+    Private Function Start(ByVal p_folder As String, ByVal p_arguments As String) As Process
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(CG_EXE_PATH, "ProDMAdministratorkit.exe") & """ " & p_arguments)
+        info.UseShellExecute = False
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("XDG_CONFIG_HOME") = p_folder
+        info.EnvironmentVariables("TMPDIR") = p_folder
+        Return Process.Start(info)
+    End Function
+
+    ''' <summary>
+    ''' Waits for the condition, for at most 60 seconds.
+    ''' </summary>
+    Private Function WaitFor(ByVal p_condition As Func(Of Boolean)) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(60)
+        Do Until p_condition()
+            If DateTime.Now > until Then Return False
+            Threading.Thread.Sleep(250)
+        Loop
+        Return True
+    End Function
+
+    Private Function WindowNamed(ByVal p_name As String) As Boolean
+        Dim info As New ProcessStartInfo("xdotool", "search --name """ & p_name & """")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Using search As Process = Process.Start(info)
+            Dim found As String = search.StandardOutput.ReadToEnd()
+            search.WaitForExit()
+            Return found.Trim() <> ""
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ProgramStartsOnceWritesItsLogsAndOpensTheMainMenu()
+        Dim folder As String = NewAppFolder()
+        Dim appFolder As String = Path.Combine(folder, "garteDor", "ProDM")
+        Dim title As String
+        Using menu As New frmBPRMain()
+            title = menu.Text.Substring(0, 3)
+        End Using
+        Using first As Process = Start(folder, "")
+            Try
+                Assert.True(WaitFor(Function() WindowNamed(title)))
+                Assert.True(File.Exists(Path.Combine(appFolder, "log", DateTime.Today.ToString("yyyyMMdd"), "info.log")))
+                Assert.True(File.Exists(Path.Combine(appFolder, "ConfigData", "definition.mdb")))
+                Using second As Process = Start(folder, "")
+                    Try
+                        Assert.True(WaitFor(Function() WindowNamed(CG_DIALOG_TITLE_WARNING)))
+                    Finally
+                        second.Kill()
+                    End Try
+                End Using
+                Assert.False(first.HasExited)
+            Finally
+                first.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdminArgumentOpensTheAdminMenu()
+        Dim folder As String = NewAppFolder()
+        Dim title As String
+        Using menu As New frmMain()
+            title = menu.Text
+        End Using
+        Using admin As Process = Start(folder, "/admin")
+            Try
+                Assert.True(WaitFor(Function() WindowNamed(title)))
+            Finally
+                admin.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class
