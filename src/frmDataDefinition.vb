@@ -151,6 +151,8 @@ Public Class frmDataDefinition
             chlInputBox.Enabled = True
 
         ElseIf _RegMode = registMode.add And _ext_item_type = extendItemType.Page Then
+            ' An extension page is known by its identifier, so it gets the common one.
+            txtInnerName.Text = EXTENT_ITEM_COMMON_NAME
             txtCustomData.Enabled = False
             txtDisplayOrder.Enabled = True
             txtInnerName.Enabled = False
@@ -204,11 +206,11 @@ Public Class frmDataDefinition
         End If
 
         'LIstタイプでDDであればリストは選択不能にする
-        If ddlType.SelectedValue.Equals(CStr(7)) And Not DirectCast(_tvDataDefinition.SelectedNode.Tag, clsItem).IsDictionaryButton Then
+        If ddlType.SelectedValue.Equals(CStr(7)) And Not If(TryCast(_tvDataDefinition.SelectedNode.Tag, clsItem), New clsItem).IsDictionaryButton Then
             dtgDataList.Enabled = False
         End If
         '核変数項目の場合一部の属性は固定とする
-        If DirectCast(_tvDataDefinition.SelectedNode.Tag, clsItem).IsNotEditable Then
+        If If(TryCast(_tvDataDefinition.SelectedNode.Tag, clsItem), New clsItem).IsNotEditable Then
             txtCustomData.Enabled = False
             txtInnerName.Enabled = False
             txtInputConditionFrom.Enabled = False
@@ -227,7 +229,7 @@ Public Class frmDataDefinition
         Else
             txtDisplayOrder.Enabled = False
         End If
-        If DirectCast(_tvDataDefinition.SelectedNode.Tag, clsItem).CanEditNameOnly Then
+        If If(TryCast(_tvDataDefinition.SelectedNode.Tag, clsItem), New clsItem).CanEditNameOnly Then
             txtCustomData.Enabled = False
             txtInnerName.Enabled = False
             txtInputConditionFrom.Enabled = False

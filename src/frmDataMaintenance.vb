@@ -351,6 +351,9 @@ Public Class frmDataMaintenance
             End If
         ElseIf TypeOf tvItemTree.SelectedNode.Tag Is clsShape Then
             ctmShapeList.Visible = True
+            ' A shape node offers to add an extension page at its top level.
+            ctmNew.Text = _EXTEND_PAGE_ADD
+            ctmNew.Visible = True
         End If
     End Sub
 
@@ -473,6 +476,7 @@ Public Class frmDataMaintenance
             clsFrmDataDefinition.SetMode(frmDataDefinition.registMode.add)
             ' The kind of item added is decided by the text that ctxMenu_Opening put on ctmNew.
             If ctmNew.Text = _EXTEND_PAGE_ADD Then
+                clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Page)
             ElseIf ctmNew.Text = _EXTEND_GENRE_ADD Then
                 clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Genre)
             Else

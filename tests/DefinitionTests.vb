@@ -19,10 +19,16 @@ Public Class DefinitionTests
     End Sub
 
     <Fact>
-    Public Sub AddingAGenreAndAnExtensionItemGivesThemTheNextIdsUnderTheirParent()
+    Public Sub AddingAPageAGenreAndAnExtensionItemGivesThemTheNextIdsUnderTheirParent()
         NewConfiguredAppFolder()
         Using form As New frmDataMaintenance()
             form.Show()
+            OpenMenu(form, "1")
+            Assert.Equal("拡張タブ追加", form.ctmNew.Text)
+            Assert.Empty(Run(Sub() form.ctmNew.PerformClick(), Define(Sub(d) d.txtItemName.Text = "拡張タブ2")))
+            Assert.Equal(1, Count("select * from item where shapeid = 1 and id = 17 and type = 9 and name = 'EXTITEM' and dispname = '拡張タブ2' and parentitemid is null"))
+            Assert.Equal(Drawing.Color.Blue, Node(form, "1_17").ForeColor)
+            dbAccess.ExecuteNonQuery("delete from item where shapeid = 1 and id = 17")
             OpenMenu(form, "1_8")
             Assert.Equal("拡張分類追加", form.ctmNew.Text)
             Assert.Empty(Run(Sub() form.ctmNew.PerformClick(), Define(Sub(d)
