@@ -108,6 +108,8 @@ Public Class frmImportDistributionFile
                         MsgBox("配布ファイルの取り込みに成功しました。", MsgBoxStyle.OkOnly, CG_DIALOG_TITLE_INFORMATION)
                     End If
 
+                    ' Mono keeps a disabled dialog open on Close.
+                    Me.Enabled = True
                     Me.Close()
                 End If
             End If

@@ -32,15 +32,20 @@ Public Class CreateDistributionFileTests
     Public Sub PackageWithTemplateAndGalleryIsWrittenKeptInHistoryAndImportsBack()
         Dim folder As String = NewConfiguredAppFolder()
         Dim sources As String = NewSources(folder)
-        Using form As New frmCreateDistributionFile()
-            form.Show()
-            form.txtCreater.Text = "tester"
-            form.txtComment.Text = "with gallery"
-            form.txtTemplate.Text = sources & "\report.igt"
-            form.txtGallery.Text = sources & "\gallery.ecf"
-            form.txtDistributionFile.Text = Windows(folder) & "\out"
+        Using menu As New frmBPRMain()
+            menu.Show()
             Assert.Equal({"配布ファイルの作成を終了しました。" & Environment.NewLine & "作成したファイルをユーザーへ配布してください。"}, _
-                         Run(Sub() form.btnOK.PerformClick()))
+                         Run(Sub() menu.btnCreateDistributionFile.PerformClick(), _
+                             Sub(window)
+                                 Dim form As frmCreateDistributionFile = DirectCast(window, frmCreateDistributionFile)
+                                 form.txtCreater.Text = "tester"
+                                 form.txtComment.Text = "with gallery"
+                                 form.txtTemplate.Text = sources & "\report.igt"
+                                 form.txtGallery.Text = sources & "\gallery.ecf"
+                                 form.txtDistributionFile.Text = Windows(folder) & "\out"
+                                 form.btnOK.PerformClick()
+                             End Sub))
+            menu.Close()
         End Using
         Dim package As String = Path.Combine(folder, "out.igb")
         Dim expected As String() = {"ConfigData/definition.mdb", "ConfigData/distributionInfo.xml", "Gallery/a.sbj", "Gallery/b.sbj", _

@@ -4,17 +4,23 @@ Public Class ImportDistributionFileTests
     Public Sub DefaultPackageShowsItsInformationImportsAndIsRememberedNextTime()
         Dim folder As String = NewConfiguredAppFolder()
         File.WriteAllText(Path.Combine(folder, "ConfigData", "stale.txt"), "old")
-        Using form As New frmImportDistributionFile()
-            form.Show()
-            form.btnDefaultDefinition.PerformClick()
-            Assert.Equal("default", form.txtDistributionFilePath.Text)
-            Assert.Equal("初期設定", form.txtComment.Text)
-            Assert.Equal("2013/03/01 00:00:00", form.txtCreateTime.Text)
-            Assert.Equal("Administrator", form.txtCreator.Text)
-            Assert.Equal("3.0.0", form.txtVersion.Text)
-            Assert.Equal("ユーザー毎", form.txtDestributePosition.Text)
-            Assert.Equal("1.3.0", form.txtProductVersion.Text)
-            Assert.Equal({"初期化しました。"}, Run(Sub() form.btnOK.PerformClick()))
+        Using menu As New frmBPRMain()
+            menu.Show()
+            Assert.Equal({"初期化しました。"}, Run(Sub() menu.btnImportDistributionFile.PerformClick(), _
+                                               Sub(window)
+                                                   Dim form As frmImportDistributionFile = DirectCast(window, frmImportDistributionFile)
+                                                   form.btnDefaultDefinition.PerformClick()
+                                                   Assert.Equal("default", form.txtDistributionFilePath.Text)
+                                                   Assert.Equal("初期設定", form.txtComment.Text)
+                                                   Assert.Equal("2013/03/01 00:00:00", form.txtCreateTime.Text)
+                                                   Assert.Equal("Administrator", form.txtCreator.Text)
+                                                   Assert.Equal("3.0.0", form.txtVersion.Text)
+                                                   Assert.Equal("ユーザー毎", form.txtDestributePosition.Text)
+                                                   Assert.Equal("1.3.0", form.txtProductVersion.Text)
+                                                   form.btnOK.PerformClick()
+                                               End Sub))
+            Assert.True(menu.Visible)
+            menu.Close()
         End Using
         Assert.True(File.Exists(Path.Combine(folder, "ConfigData", "definition.mdb")))
         Assert.False(File.Exists(Path.Combine(folder, "ConfigData", "stale.txt")))
@@ -50,14 +56,19 @@ Public Class EditDictionaryTests
     <Fact>
     Public Sub EditsOfTwoCategoriesAreSavedOnOkAndShownNextTime()
         NewConfiguredAppFolder()
-        Using form As New frmEditmDictionaryItem()
-            form.Show()
-            Assert.Equal("就業規則" & vbCrLf & "経理規程", form.txtItemList.Text)
-            form.txtItemList.Text = "規程A" & vbCrLf & "規程'B"
-            form.cmbItem.SelectedIndex = 2
-            Assert.Equal("会計システム" & vbCrLf & "人事システム", form.txtItemList.Text)
-            form.txtItemList.Text = "販売システム" & vbCrLf
-            form.btnOK.PerformClick()
+        Using menu As New frmBPRMain()
+            menu.Show()
+            Run(Sub() menu.btnDictionaryEdit.PerformClick(), _
+                Sub(window)
+                    Dim form As frmEditmDictionaryItem = DirectCast(window, frmEditmDictionaryItem)
+                    Assert.Equal("就業規則" & vbCrLf & "経理規程", form.txtItemList.Text)
+                    form.txtItemList.Text = "規程A" & vbCrLf & "規程'B"
+                    form.cmbItem.SelectedIndex = 2
+                    Assert.Equal("会計システム" & vbCrLf & "人事システム", form.txtItemList.Text)
+                    form.txtItemList.Text = "販売システム" & vbCrLf
+                    form.btnOK.PerformClick()
+                End Sub)
+            menu.Close()
         End Using
         Using form As New frmEditmDictionaryItem()
             form.Show()

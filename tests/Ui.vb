@@ -38,7 +38,15 @@ Friend Module Ui
         Dim failure As Exception = Nothing
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim timer As New Timer With {.Interval = 100}
+        Dim deadline As DateTime = DateTime.Now.AddSeconds(60)
         AddHandler timer.Tick, Sub()
+                                   If DateTime.Now > deadline Then
+                                       ' A window that did not close: fail rather than wait.
+                                       failure = New TimeoutException("A window stayed open.")
+                                       For Each window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) Not known.Contains(f) OrElse f.Modal).ToList()
+                                           window.Dispose()
+                                       Next
+                                   End If
                                    For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                        If known.Contains(window) OrElse Not window.Visible Then Continue For
                                        known.Add(window)
