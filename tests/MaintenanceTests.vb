@@ -3,25 +3,30 @@ Public Class MaintenanceTests
     <Fact>
     Public Sub TreeFollowsPurposeDiagramTypeAndShapeAndReloadsWithF5()
         NewConfiguredAppFolder()
-        Using form As New frmDataMaintenance()
-            form.Show()
-            Assert.Equal({"Diagram"}, form.tvItemTree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            Assert.Equal({"拡張タブ1", "表題", "規程", "基本情報", "辞書"}, Node(form, "1").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            Assert.Equal({"作成者", "作成日"}, Node(form, "1_3").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            Assert.Equal(Drawing.Color.Blue, Node(form, "1_10").ForeColor)
-            form.ddlShape.SelectedValue = 2
-            Assert.Equal({"表題", "プロセス情報"}, Node(form, "2").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            Assert.Equal(Drawing.Color.GreenYellow, Node(form, "2_1").ForeColor)
-            Assert.Empty(Run(Sub() form.ddlPurpose.SelectedValue = 2))
-            Assert.Equal({"表題"}, Node(form, "4").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            form.ddlPurpose.SelectedValue = 1
-            form.ddlDiagramType.SelectedValue = 2
-            Assert.Equal({"記述", "部署"}, Node(form, "6").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            dbAccess.ExecuteNonQuery("update item set dispname = '改名' where shapeid = 6 and id = 1")
-            form.tvItemTree.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(form.tvItemTree, {New KeyEventArgs(Keys.F5)})
-            Assert.Equal("改名", Node(form, "6_1").Text)
-            form.Close()
+        Using admin As New frmMain()
+            admin.Show()
+            Assert.Empty(Run(Sub() admin.btnMaintenance.PerformClick(), _
+                Sub(window)
+                    Dim form As frmDataMaintenance = DirectCast(window, frmDataMaintenance)
+                    Assert.Equal({"Diagram"}, form.tvItemTree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    Assert.Equal({"拡張タブ1", "表題", "規程", "基本情報", "辞書"}, Node(form, "1").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    Assert.Equal({"作成者", "作成日"}, Node(form, "1_3").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    Assert.Equal(Drawing.Color.Blue, Node(form, "1_10").ForeColor)
+                    form.ddlShape.SelectedValue = 2
+                    Assert.Equal({"表題", "プロセス情報"}, Node(form, "2").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    Assert.Equal(Drawing.Color.GreenYellow, Node(form, "2_1").ForeColor)
+                    form.ddlPurpose.SelectedValue = 2
+                    Assert.Equal({"表題"}, Node(form, "4").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    form.ddlPurpose.SelectedValue = 1
+                    form.ddlDiagramType.SelectedValue = 2
+                    Assert.Equal({"記述", "部署"}, Node(form, "6").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                    dbAccess.ExecuteNonQuery("update item set dispname = '改名' where shapeid = 6 and id = 1")
+                    form.tvItemTree.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                        .Invoke(form.tvItemTree, {New KeyEventArgs(Keys.F5)})
+                    Assert.Equal("改名", Node(form, "6_1").Text)
+                    form.btnOK.PerformClick()
+                End Sub))
+            admin.Close()
         End Using
     End Sub
 
