@@ -1,19 +1,28 @@
 Public Class DefinitionTests
 
     <Fact>
-    Public Sub ChangingAnItemsNameAndOrderIsSavedAndRedrawn()
+    Public Sub ChangingAnItemShowsItsStoredRulesAndSavesItsNameAndOrder()
         NewConfiguredAppFolder()
         Using form As New frmDataMaintenance()
             form.Show()
             OpenMenu(form, "1_4")
+            Run(Sub() form.ctmChange.PerformClick(), Sub(window)
+                                                         Dim d As frmDataDefinition = DirectCast(window, frmDataDefinition)
+                                                         Assert.Equal("2", d.ddlType.SelectedValue)
+                                                         Assert.Equal({0, 2}, d.chlInputBox.CheckedIndices.Cast(Of Integer)())
+                                                         d.btnCancel.PerformClick()
+                                                     End Sub)
+            OpenMenu(form, "1_10")
             Assert.Empty(Run(Sub() form.ctmChange.PerformClick(), Define(Sub(d)
-                                                                             Assert.Equal("Diagram\基本情報", d.txtPlace.Text)
-                                                                             Assert.Equal("作成者", d.txtItemName.Text)
-                                                                             d.txtItemName.Text = "起票者"
+                                                                             Assert.Equal("Diagram\拡張タブ1\分類1", d.txtPlace.Text)
+                                                                             Assert.Equal("拡張テキスト", d.txtItemName.Text)
+                                                                             Assert.True(d.chlInputBox.GetItemChecked(0))
+                                                                             Assert.True(d.txtDisplayOrder.Enabled)
+                                                                             d.txtItemName.Text = "拡張テキスト改"
                                                                              d.txtDisplayOrder.Text = "9"
                                                                          End Sub)))
-            Assert.Equal(1, Count("select * from item where shapeid = 1 and id = 4 and dispname = '起票者' and displayorder = 9 and inputcondition = '1 3'"))
-            Assert.Equal({"作成日", "起票者"}, Node(form, "1_3").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal(1, Count("select * from item where shapeid = 1 and id = 10 and dispname = '拡張テキスト改' and displayorder = 9 and inputcondition = '1'"))
+            Assert.Equal("拡張テキスト改", Node(form, "1_9").LastNode.Text)
             form.Close()
         End Using
     End Sub
