@@ -58,15 +58,31 @@ Public Class StartTests
         Return True
     End Function
 
-    Private Function WindowNamed(ByVal p_name As String) As Boolean
+    ''' <summary>
+    ''' The X windows whose name holds p_name.
+    ''' </summary>
+    Private Function WindowsNamed(ByVal p_name As String) As String()
         Dim info As New ProcessStartInfo("xdotool", "search --name """ & p_name & """")
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         Using search As Process = Process.Start(info)
             Dim found As String = search.StandardOutput.ReadToEnd()
             search.WaitForExit()
-            Return found.Trim() <> ""
+            Return found.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
         End Using
+    End Function
+
+    ''' <summary>
+    ''' Starts the program and waits for a window named p_name that was not there before.
+    ''' </summary>
+    Private Function StartAndWait(ByVal p_folder As String, ByVal p_arguments As String, ByVal p_name As String) As Process
+        Dim before As String() = WindowsNamed(p_name)
+        Dim started As Process = Start(p_folder, p_arguments)
+        If Not WaitFor(Function() WindowsNamed(p_name).Except(before).Any()) Then
+            started.Kill()
+            Assert.Fail("No new window named " & p_name)
+        End If
+        Return started
     End Function
 
     <Fact>
@@ -77,18 +93,11 @@ Public Class StartTests
         Using menu As New frmBPRMain()
             title = menu.Text.Substring(0, 3)
         End Using
-        Using first As Process = Start(folder, "")
+        Using first As Process = StartAndWait(folder, "", title)
             Try
-                Assert.True(WaitFor(Function() WindowNamed(title)))
                 Assert.True(File.Exists(Path.Combine(appFolder, "log", DateTime.Today.ToString("yyyyMMdd"), "info.log")))
                 Assert.True(File.Exists(Path.Combine(appFolder, "ConfigData", "definition.mdb")))
-                Using second As Process = Start(folder, "")
-                    Try
-                        Assert.True(WaitFor(Function() WindowNamed(CG_DIALOG_TITLE_WARNING)))
-                    Finally
-                        second.Kill()
-                    End Try
-                End Using
+                StartAndWait(folder, "", CG_DIALOG_TITLE_WARNING).Kill()
                 Assert.False(first.HasExited)
             Finally
                 first.Kill()
@@ -103,13 +112,7 @@ Public Class StartTests
         Using menu As New frmMain()
             title = menu.Text
         End Using
-        Using admin As Process = Start(folder, "/admin")
-            Try
-                Assert.True(WaitFor(Function() WindowNamed(title)))
-            Finally
-                admin.Kill()
-            End Try
-        End Using
+        StartAndWait(folder, "/admin", title).Kill()
     End Sub
 
 End Class
