@@ -32,6 +32,7 @@ Public Class CreateDistributionFileTests
     Public Sub PackageWithTemplateAndGalleryIsWrittenKeptInHistoryAndImportsBack()
         Dim folder As String = NewConfiguredAppFolder()
         Dim sources As String = NewSources(folder)
+        dbAccess.ExecuteNonQuery("update subcode set value3 = '0.9.0' where code = 'LOCALIZE' and subcode = '1020'")
         Using menu As New frmBPRMain()
             menu.Show()
             Assert.Equal({"配布ファイルの作成を終了しました。" & Environment.NewLine & "作成したファイルをユーザーへ配布してください。"}, _
@@ -70,6 +71,7 @@ Public Class CreateDistributionFileTests
             import.txtDistributionFilePath.Text = package
             Assert.Equal({"配布ファイルの取り込みに成功しました。"}, Run(Sub() import.btnOK.PerformClick()))
         End Using
+        Assert.Equal(1, Count("select * from subcode where code = 'LOCALIZE' and subcode = '1020' and value3 = '" & CG_PRODUCT_VERSION & "'"))
     End Sub
 
     <Fact>
