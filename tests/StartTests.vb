@@ -85,18 +85,24 @@ Public Class StartTests
         Return started
     End Function
 
+    ''' <summary>
+    ''' Whether the started program's log of today holds p_text.
+    ''' </summary>
+    Private Function Logged(ByVal p_folder As String, ByVal p_text As String) As Boolean
+        Dim log As String = Path.Combine(p_folder, "garteDor", "ProDM", "log", DateTime.Today.ToString("yyyyMMdd"), "info.log")
+        If Not File.Exists(log) Then Return False
+        Using reader As New StreamReader(New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return reader.ReadToEnd().Contains(p_text)
+        End Using
+    End Function
+
     <Fact>
     Public Sub ProgramStartsOnceWritesItsLogsAndOpensTheMainMenu()
         Dim folder As String = NewAppFolder()
-        Dim appFolder As String = Path.Combine(folder, "garteDor", "ProDM")
-        Dim title As String
-        Using menu As New frmBPRMain()
-            title = menu.Text.Substring(0, 3)
-        End Using
-        Using first As Process = StartAndWait(folder, "", title)
+        Using first As Process = StartAndWait(folder, "", "BPR")
             Try
-                Assert.True(File.Exists(Path.Combine(appFolder, "log", DateTime.Today.ToString("yyyyMMdd"), "info.log")))
-                Assert.True(File.Exists(Path.Combine(appFolder, "ConfigData", "definition.mdb")))
+                Assert.True(WaitFor(Function() Logged(folder, "frmBPRMain frmBPRMain_Load END")))
+                Assert.True(File.Exists(Path.Combine(folder, "garteDor", "ProDM", "ConfigData", "definition.mdb")))
                 StartAndWait(folder, "", CG_DIALOG_TITLE_WARNING).Kill()
                 Assert.False(first.HasExited)
             Finally
@@ -108,11 +114,14 @@ Public Class StartTests
     <Fact>
     Public Sub AdminArgumentOpensTheAdminMenu()
         Dim folder As String = NewAppFolder()
-        Dim title As String
-        Using menu As New frmMain()
-            title = menu.Text
+        Using admin As Process = Start(folder, "/admin")
+            Try
+                Assert.True(WaitFor(Function() Logged(folder, "frmMain frmMain_Load END")))
+                Assert.False(Logged(folder, "frmBPRMain"))
+            Finally
+                admin.Kill()
+            End Try
         End Using
-        StartAndWait(folder, "/admin", title).Kill()
     End Sub
 
 End Class
