@@ -296,7 +296,7 @@ Namespace Global.System.Data.OleDb
                     Dim itemMask As String = mask.Substring(itemStart, i - itemStart).Trim()
                     itemStart = i + 1
                     Dim star As Match = Regex.Match(item, "^(\w+)\.\*$")
-                    Dim column As Match = Regex.Match(item, "^(\w+)\.(\w+|""[^""]+"")$")
+                    Dim column As Match = Regex.Match(item, "^(\w+)\.(\w+)$")
                     If star.Success Then
                         zAddStar(star.Groups(1).Value, rest, p_connection, exprs, names, sources)
                     ElseIf item = "*" Then
@@ -311,7 +311,7 @@ Namespace Global.System.Data.OleDb
                         sources.Add(Nothing)
                     ElseIf column.Success Then
                         exprs.Add(item)
-                        names.Add(column.Groups(2).Value.Trim(""""c))
+                        names.Add(column.Groups(2).Value)
                         sources.Add(column.Groups(1).Value)
                     Else
                         exprs.Add(item)
