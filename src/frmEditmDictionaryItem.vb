@@ -166,8 +166,8 @@ Public Class frmEditmDictionaryItem
         Dim l_arr_Value As New System.Collections.ArrayList
         Dim i As Integer
         Dim l_arrStrLine() As String
-        ' "a" CRLF "b" CRLF splits into "a", "b", "".
-        l_arrStrLine = Split(Me.txtItemList.Text, vbCrLf)
+        ' "a" CRLF "b" CRLF splits into "a", "b", ""; a typed line may end in LF alone.
+        l_arrStrLine = Split(Replace(Me.txtItemList.Text, vbCrLf, vbLf), vbLf)
         For i = LBound(l_arrStrLine) To UBound(l_arrStrLine)
             l_arr_Value.Add(l_arrStrLine(i))
         Next i

@@ -62,7 +62,7 @@ Public Class EditDictionaryTests
                 Sub(window)
                     Dim form As frmEditmDictionaryItem = DirectCast(window, frmEditmDictionaryItem)
                     Assert.Equal("就業規則" & vbCrLf & "経理規程", form.txtItemList.Text)
-                    form.txtItemList.Text = "規程A" & vbCrLf & "規程'B"
+                    form.txtItemList.Text = "規程A" & vbLf & "規程'B"
                     form.cmbItem.SelectedIndex = 2
                     Assert.Equal("会計システム" & vbCrLf & "人事システム", form.txtItemList.Text)
                     form.txtItemList.Text = "販売システム" & vbCrLf
