@@ -704,7 +704,7 @@ Public Class frmCreateDistributionFile
         tmpresultEnum = openTemplate.ShowDialog()
         If tmpresultEnum = Windows.Forms.DialogResult.OK _
             Or tmpresultEnum = Windows.Forms.DialogResult.Yes Then
-            txtTemplate.Text = openTemplate.FileName
+            txtTemplate.Text = openTemplate.FileName.Replace("/", "\")
         End If
         openTemplate.Dispose()
 
@@ -727,7 +727,7 @@ Public Class frmCreateDistributionFile
             tmpresultEnum = saveDistributionFile.ShowDialog()
             If tmpresultEnum = Windows.Forms.DialogResult.OK _
                 Or tmpresultEnum = Windows.Forms.DialogResult.Yes Then
-                txtDistributionFile.Text = saveDistributionFile.FileName
+                txtDistributionFile.Text = saveDistributionFile.FileName.Replace("/", "\")
             End If
         Finally
             saveDistributionFile.Dispose()
@@ -750,7 +750,7 @@ Public Class frmCreateDistributionFile
             tmpresultEnum = openGallery.ShowDialog()
             If tmpresultEnum = Windows.Forms.DialogResult.OK _
                 Or tmpresultEnum = Windows.Forms.DialogResult.Yes Then
-                txtGallery.Text = openGallery.FileName
+                txtGallery.Text = openGallery.FileName.Replace("/", "\")
             End If
         Finally
             openGallery.Dispose()

@@ -22,6 +22,14 @@ Public Class CreateDistributionFileTests
         Return p_path.Replace("/", "\")
     End Function
 
+    ''' <summary>
+    ''' Answers a file dialog as a user does: types the path as the file name and presses Open or Save.
+    ''' </summary>
+    Private Sub Choose(ByVal p_dialog As Form, ByVal p_path As String)
+        p_dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = p_path
+        p_dialog.AcceptButton.PerformClick()
+    End Sub
+
     Private Function Entries(ByVal p_package As String) As List(Of String)
         Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(p_package)
             Return zip.EntryFileNames.Where(Function(n) Not n.EndsWith("/")).OrderBy(Function(n) n, StringComparer.Ordinal).ToList()
@@ -31,19 +39,25 @@ Public Class CreateDistributionFileTests
     <Fact>
     Public Sub PackageWithTemplateAndGalleryIsWrittenKeptInHistoryAndImportsBack()
         Dim folder As String = NewConfiguredAppFolder()
-        Dim sources As String = NewSources(folder)
+        NewSources(folder)
         dbAccess.ExecuteNonQuery("update subcode set value3 = '0.9.0' where code = 'LOCALIZE' and subcode = '1020'")
+        ' Chosen in the screen's file dialogs, in the order of its three 参照 buttons below.
+        Dim chosen As New Queue(Of String)({Path.Combine(folder, "sources", "report.igt"), Path.Combine(folder, "sources", "gallery.ecf"), Path.Combine(folder, "out")})
         Using menu As New frmBPRMain()
             menu.Show()
             Assert.Equal({"配布ファイルの作成を終了しました。" & Environment.NewLine & "作成したファイルをユーザーへ配布してください。"}, _
                          Run(Sub() menu.btnCreateDistributionFile.PerformClick(), _
                              Sub(window)
+                                 If TypeOf window IsNot frmCreateDistributionFile Then
+                                     Choose(window, chosen.Dequeue())
+                                     Return
+                                 End If
                                  Dim form As frmCreateDistributionFile = DirectCast(window, frmCreateDistributionFile)
                                  form.txtCreater.Text = "tester"
                                  form.txtComment.Text = "with gallery"
-                                 form.txtTemplate.Text = sources & "\report.igt"
-                                 form.txtGallery.Text = sources & "\gallery.ecf"
-                                 form.txtDistributionFile.Text = Windows(folder) & "\out"
+                                 form.btnTemplateRef.PerformClick()
+                                 form.btnGalleryRef.PerformClick()
+                                 form.btnDistributionFileRef.PerformClick()
                                  form.btnOK.PerformClick()
                              End Sub))
             menu.Close()
@@ -84,7 +98,7 @@ Public Class CreateDistributionFileTests
         File.WriteAllText(Path.Combine(folder, "sources", "lost.ecf"), _
             "[Subjects]" & vbCrLf & "Count=1" & vbCrLf & "0=Lost" & vbCrLf & "[Lost]" & vbCrLf & "Path=sub\lost.sbj" & vbCrLf)
         Dim cases As New List(Of String())
-        cases.Add({target & "|", "", "", "配布ファイルのパスに無効な文字が含まれています。"})
+        cases.Add({Windows(folder) & "/out.igb", "", "", "配布ファイルのパスに無効な文字が含まれています。"})
         cases.Add({Windows(folder) & "\missing\out.igb", "", "", "指定されたフォルダは存在しません。"})
         cases.Add({Windows(folder) & "\.igb", "", "", "ファイル名が入力されていません。"})
         cases.Add({"", "", "", "配布ファイルの作成場所を指定してください。"})
