@@ -329,12 +329,13 @@ Public Class frmDataMaintenance
             s_type = CType(tvItemTree.SelectedNode.Tag, clsItem).TYPE
             ctmChange.Visible = True
             If IsExtItemNode(tvItemTree.SelectedNode, True) = True Then
-                ' TYPE is compared as a string here. A type 9 node offers to add a genre, and a
-                ' type 18 node offers to add an item and to delete. Any other extension node
-                ' offers delete only.
+                ' TYPE is compared as a string here. A type 9 node offers to add a genre and to
+                ' delete, and a type 18 node offers to add an item and to delete. Any other
+                ' extension node offers delete only.
                 If CStr(9).Equals(s_type) Then
                     ctmNew.Text = _EXTEND_GENRE_ADD
                     ctmNew.Visible = True
+                    ctmDelete.Visible = True
                 ElseIf CStr(18).Equals(s_type) Then
                     ctmNew.Text = _EXTEND_ITEM_ADD
                     ctmNew.Visible = True
@@ -603,9 +604,9 @@ Public Class frmDataMaintenance
             ' The configuration folder is checked before the image folder, so a file with the same
             ' name in the configuration folder is the one shown.
             If System.IO.File.Exists(Path.Combine(CG_APP_CONF_PATH, p_cls_item.ImageName)) Then
-                Me.picImageBox.Image = Image.FromFile(Path.Combine(CG_APP_CONF_PATH, p_cls_item.ImageName))
+                Me.picImageBox.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Path.Combine(CG_APP_CONF_PATH, p_cls_item.ImageName))))
             ElseIf System.IO.File.Exists(Path.Combine(CG_APP_IMAGE_PATH, p_cls_item.ImageName)) Then
-                Me.picImageBox.Image = Image.FromFile(Path.Combine(CG_APP_IMAGE_PATH, p_cls_item.ImageName))
+                Me.picImageBox.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Path.Combine(CG_APP_IMAGE_PATH, p_cls_item.ImageName))))
             End If
         End If
     End Sub

@@ -2,7 +2,12 @@ Public Class MaintenanceTests
 
     <Fact>
     Public Sub TreeFollowsPurposeDiagramTypeAndShapeAndReloadsWithF5()
-        NewConfiguredAppFolder()
+        Dim folder As String = NewConfiguredAppFolder()
+        ' The first item of the top shape, drawn when the screen opens, has a picture in ConfigData.
+        Using picture As New Drawing.Bitmap(320, 240)
+            picture.Save(Path.Combine(folder, "ConfigData", "page.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        dbAccess.ExecuteNonQuery("update item set imagename = 'page.png' where shapeid = 1 and id = 8")
         Using admin As New frmMain()
             admin.Show()
             Assert.Empty(Run(Sub() admin.btnMaintenance.PerformClick(), _
@@ -12,6 +17,7 @@ Public Class MaintenanceTests
                     Assert.Equal({"拡張タブ1", "表題", "規程", "基本情報", "辞書"}, Node(form, "1").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                     Assert.Equal({"作成者", "作成日"}, Node(form, "1_3").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                     Assert.Equal(Drawing.Color.Blue, Node(form, "1_10").ForeColor)
+                    Assert.Equal(New Drawing.Size(320, 240), form.picImageBox.Image.Size)
                     form.ddlShape.SelectedValue = 2
                     Assert.Equal({"表題", "プロセス情報"}, Node(form, "2").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                     Assert.Equal(Drawing.Color.GreenYellow, Node(form, "2_1").ForeColor)
@@ -41,6 +47,7 @@ Public Class MaintenanceTests
             Assert.Equal(0, Count("select * from item where shapeid = 1 and id = 12"))
             Assert.Equal(0, Count("select * from itemlist where shapeid = 1 and itemid = 12"))
             OpenMenu(form, "1_8")
+            Assert.True(form.ctmDelete.Available)
             Assert.StartsWith("「拡張タブ1」を削除すると下位の要素も削除されます。", Run(Sub() form.ctmDelete.PerformClick(), p_button:="Cancel").Single())
             Assert.Equal(1, Count("select * from item where shapeid = 1 and id = 8"))
             Run(Sub() form.ctmDelete.PerformClick())
