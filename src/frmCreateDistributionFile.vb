@@ -351,6 +351,8 @@ Public Class frmCreateDistributionFile
                 MsgBox("配布ファイル作成時にエラーが発生しました。" & vbCrLf & _
                 "作成先のフォルダに対して書き込み権限を持っているか確認してください。", , CG_DIALOG_TITLE_WARNING)
                 clsLogger.getInstance.WriteLog(ex2.ToString, clsLogger.logMode._error)
+                ' No archive was made, so there is nothing to copy.
+                Return declaredReturnBoolean
             End Try
             ' File.Copy does not overwrite. The destination is absent here only because
             ' zInputCheck deleted any existing file and removed its own probe file.
@@ -359,6 +361,7 @@ Public Class frmCreateDistributionFile
             MsgBox("指定されたファイル名ではパスが長すぎるため処理ができません。" & vbCrLf & _
                     "より階層の浅い別フォルダへの出力をお試しください。" & vbCrLf, , CG_DIALOG_TITLE_ERROR)
             clsLogger.getInstance.WriteLog(Me.Name, "zCreateDistributionFile", ex.ToString, clsLogger.logMode._error)
+            Return declaredReturnBoolean
         End Try
         declaredReturnBoolean = True
         clsLogger.getInstance.WriteLog(Me.Name, "zCompressFileOutpt", Nothing, clsLogger.logMode._end)
@@ -377,7 +380,7 @@ Public Class frmCreateDistributionFile
                 p_fdi_fileDialog.FileName = String.Empty
             ElseIf p_str_path.IndexOf("\") > 0 AndAlso Directory.Exists(p_str_path.Substring(0, p_str_path.LastIndexOf("\"))) Then
                 p_fdi_fileDialog.InitialDirectory = p_str_path.Substring(0, p_str_path.LastIndexOf("\"))
-                p_fdi_fileDialog.FileName = p_str_path.Substring(p_str_path.IndexOf("\"))
+                p_fdi_fileDialog.FileName = p_str_path.Substring(p_str_path.LastIndexOf("\") + 1)
             End If
         End If
         clsLogger.getInstance.WriteLog(Me.Name, "zSetFileDialogDefault", Nothing, clsLogger.logMode._end)
@@ -437,6 +440,10 @@ Public Class frmCreateDistributionFile
         If Path.GetFileNameWithoutExtension(txtDistributionFile.Text).Equals(String.Empty) Then
             Call MsgBox("ファイル名が入力されていません。" & vbCrLf & "有効なファイル名を入力してください。", , CG_DIALOG_TITLE_WARNING)
             Return declaredReturnBoolean
+        End If
+        ' A name without an extension is written with ".igb", so that is the file checked below.
+        If Path.GetExtension(txtDistributionFile.Text) = String.Empty Then
+            txtDistributionFile.Text = txtDistributionFile.Text + ".igb"
         End If
 
         If Not txtGallery.Text = String.Empty Then
@@ -779,7 +786,9 @@ Public Class frmCreateDistributionFile
             If Not zCopyToWork() Then
                 Return
             End If
-            zCompressFileOutput()
+            If Not zCompressFileOutput() Then
+                Return
+            End If
 
             ' Entries are saved only when every earlier step returned True.
             SaveSetting(Application.ProductName, Me.Name, txtCreater.Name, txtCreater.Text)
@@ -789,7 +798,7 @@ Public Class frmCreateDistributionFile
             SaveSetting(Application.ProductName, Me.Name, txtComment.Name, txtComment.Text)
             zReserveRadioButtonSetting(grbDistributionFile)
 
-            ' Checks the path that may now carry the ".igb" added in zCompressFileOutput. An
+            ' Checks the path that may now carry the ".igb" added in zInputCheck. An
             ' EFS-encrypted output gets a reminder to decrypt it before handing it out.
             If (File.GetAttributes(txtDistributionFile.Text) And FileAttributes.Encrypted) = FileAttributes.Encrypted Then
                 MsgBox("配布ファイルの作成を終了しました。" & Environment.NewLine & _

@@ -84,6 +84,9 @@ Public Class frmImportDistributionFile
                     Exit Sub
                 End If
                 clsDistribution = New clsDistributionFile(txtDistributionFilePath.Text, False)
+                ' A typed path shows its own package's values, which are the ones saved below.
+                Call zSetDefinitionInfoFromDistribution(clsDistribution)
+                Call zSetProductVersion(txtDistributionFilePath.Text)
             End If
 
             If Not clsDistribution Is Nothing Then

@@ -82,8 +82,10 @@ Public Class CreateDistributionFileTests
         End Using
         Using import As New frmImportDistributionFile()
             import.Show()
+            import.btnDefaultDefinition.PerformClick()
             import.txtDistributionFilePath.Text = package
             Assert.Equal({"配布ファイルの取り込みに成功しました。"}, Run(Sub() import.btnOK.PerformClick()))
+            Assert.Equal("with gallery", import.txtComment.Text)
         End Using
         Assert.Equal(1, Count("select * from subcode where code = 'LOCALIZE' and subcode = '1020' and value3 = '" & CG_PRODUCT_VERSION & "'"))
     End Sub
@@ -134,6 +136,8 @@ Public Class CreateDistributionFileTests
             form.txtDistributionFile.Text = Windows(target)
             Assert.StartsWith("ファイルはすでに存在しています。", Run(Sub() form.btnOK.PerformClick(), p_button:="Cancel").Single())
             Assert.Equal("old", File.ReadAllText(target))
+            form.txtDistributionFile.Text = Windows(Path.Combine(folder, "out"))
+            Assert.StartsWith("ファイルはすでに存在しています。", Run(Sub() form.btnOK.PerformClick(), p_button:="Cancel").Single())
             Assert.Equal(2, Run(Sub() form.btnOK.PerformClick()).Count)
         End Using
         Assert.Contains("ConfigData/definition.mdb", Entries(target))
