@@ -149,6 +149,8 @@ Public Class clsDistributionInfo
             result = dt.ToString("yyyy/MM/dd HH:mm:ss")
         ElseIf (tmpDate.Length = 12 Or tmpDate.Length = 11) Then
             'Access 2003
+            ' A one-digit year gives eleven digits; the leading zero restores the twelve-digit layout.
+            tmpDate = tmpDate.PadLeft(12, "0"c)
             dt = New DateTime(CInt(tmpDate.Substring(0, 2)) + 1988, tmpDate.Substring(2, 2), tmpDate.Substring(4, 2), tmpDate.Substring(6, 2), tmpDate.Substring(8, 2), tmpDate.Substring(10, 2))
             result = dt.ToString("yyyy/MM/dd HH:mm:ss")
         End If

@@ -37,7 +37,8 @@ Public Class frmEditmDictionaryItem
         clsLogger.getInstance().WriteLog(clsLogger.logMode._start)
         ' Only the visible category's edits are still in the text box; the others were saved to
         ' the hash when the selection changed.
-        zReloadItemHashFromForm(cmbItem.SelectedItem.row("id"))
+        ' With no category there is nothing to keep.
+        If cmbItem.SelectedItem IsNot Nothing Then zReloadItemHashFromForm(cmbItem.SelectedItem.row("id"))
         'DB REFLECTION
         Dim i As Integer
         Dim j As Integer
@@ -126,7 +127,8 @@ Public Class frmEditmDictionaryItem
             l_str_sql = "select * from itemlist where itemid = " + l_str_id
             Using l_reader As System.Data.OleDb.OleDbDataReader = dbAccess.executeQuery(l_str_sql)
                 While l_reader.Read()
-                    l_arr_value.Add(l_reader("Value"))
+                    ' Only the dictionary's own rows (shape 0) are listed; the query returns every shape's.
+                    If CInt(l_reader("ShapeID")) = 0 Then l_arr_value.Add(l_reader("Value"))
                 End While
                 l_reader.Close()
             End Using

@@ -49,6 +49,11 @@ Public Class ImportDistributionFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnOldPackagesCreationDateWithAOneDigitYearIsShown()
+        Assert.Equal("1997/03/01 10:20:30", New clsDistributionInfo("2.1.7", "9/03/01 10:20:30", "Administrator", "").GetShowDateString())
+    End Sub
+
 End Class
 
 Public Class EditDictionaryTests
@@ -78,6 +83,12 @@ Public Class EditDictionaryTests
             form.cmbItem.SelectedIndex = 2
             Assert.Equal("販売システム", form.txtItemList.Text)
             form.Close()
+        End Using
+        dbAccess.ExecuteNonQuery("delete from item where shapeid = 0 and name in ('Regulations','Document','SystemName')")
+        Using form As New frmEditmDictionaryItem()
+            form.Show()
+            form.btnOK.PerformClick()
+            Assert.False(form.Visible)
         End Using
     End Sub
 
