@@ -900,14 +900,15 @@ Public Class frmDataDefinition
     Private Function zGetNewItemID(ByVal p_int_shapeID As Integer) As Integer
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         Dim tmp_str_sql As String
-        Dim tmp_int_newID As Integer
+        Dim tmp_int_newID As Integer = 1
 
         ' The new ID is max(ID) + 1 within the shape. For example, existing IDs 1, 2 and 7 give 8.
+        ' A shape without items has no maximum, and its first item gets 1.
         tmp_str_sql = "select max(ID) + 1 as maxid from item where shapeid = " & p_int_shapeID
 
         Using tmp_dr_result = dbAccess.executeQuery(tmp_str_sql)
             Try
-                If tmp_dr_result.Read Then
+                If tmp_dr_result.Read AndAlso Not IsDBNull(tmp_dr_result.Item(0)) Then
                     tmp_int_newID = tmp_dr_result.GetInt32(0)
                 End If
             Finally
@@ -1034,7 +1035,7 @@ Public Class frmDataDefinition
                 ddlType.SelectedValue <> 13 And _
                 ddlType.SelectedValue <> 19 And _
                 ddlType.SelectedValue <> 21 And _
-                ddlType.SelectedValue <> 19 And _
+                ddlType.SelectedValue <> 20 And _
                 ddlType.SelectedValue <> 22 And _
                 ddlType.SelectedValue <> 19 And _
                 ddlType.SelectedValue <> 23 Then

@@ -61,7 +61,7 @@ Public Class frmDataMaintenance
         Dim s_cre_sql As String
         Dim int_keep_shape As Integer
         Dim s_beforeNo As String = ""
-        Dim str_selectNode As String
+        Dim str_selectNode As String = ""
         Dim str_itemKey As String
         Dim shape As String
 
@@ -325,6 +325,11 @@ Public Class frmDataMaintenance
         ctmShareItemChange.Visible = False
         ctmShapeList.Visible = False
 
+        ' With no node selected there is nothing to offer, so the menu does not open.
+        If tvItemTree.SelectedNode Is Nothing Then
+            e.Cancel = True
+            Return
+        End If
         If TypeOf tvItemTree.SelectedNode.Tag Is clsItem Then
             s_type = CType(tvItemTree.SelectedNode.Tag, clsItem).TYPE
             ctmChange.Visible = True
@@ -599,7 +604,11 @@ Public Class frmDataMaintenance
 
         ' This black rectangle is drawn straight onto the control and is not kept. The next
         ' repaint erases it, while the Paint handler redraws the selected item's red frame.
-        Me.picImageBox.CreateGraphics.DrawRectangle(New Pen(Brushes.Black), p_cls_item.X, p_cls_item.Y, p_cls_item.Width, p_cls_item.Height)
+        Using l_gra As Graphics = Me.picImageBox.CreateGraphics, l_pen As New Pen(Brushes.Black)
+            l_gra.DrawRectangle(l_pen, p_cls_item.X, p_cls_item.Y, p_cls_item.Width, p_cls_item.Height)
+        End Using
+        ' The picture shown before is let go once another one replaces it.
+        Dim l_img_before As Image = Me.picImageBox.Image
         If p_cls_item.ImageName Is Nothing = False Then
             ' The configuration folder is checked before the image folder, so a file with the same
             ' name in the configuration folder is the one shown.
@@ -609,6 +618,7 @@ Public Class frmDataMaintenance
                 Me.picImageBox.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Path.Combine(CG_APP_IMAGE_PATH, p_cls_item.ImageName))))
             End If
         End If
+        If l_img_before IsNot Nothing AndAlso l_img_before IsNot Me.picImageBox.Image Then l_img_before.Dispose()
     End Sub
 
     Private Sub picImageBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picImageBox.Paint
@@ -618,7 +628,9 @@ Public Class frmDataMaintenance
             p_cls_item = tvItemTree.SelectedNode.Tag
             ' The selected item's frame is redrawn in red, 3 pixels wide, on every paint. Shape
             ' nodes get no frame.
-            e.Graphics.DrawRectangle(New Pen(Brushes.Red, 3), p_cls_item.X, p_cls_item.Y, p_cls_item.Width, p_cls_item.Height)
+            Using l_pen As New Pen(Brushes.Red, 3)
+                e.Graphics.DrawRectangle(l_pen, p_cls_item.X, p_cls_item.Y, p_cls_item.Width, p_cls_item.Height)
+            End Using
         End If
     End Sub
 
