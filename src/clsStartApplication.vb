@@ -37,6 +37,8 @@ Public Class clsStartApplication
             clsLogger.getInstance.WriteLog(ex.ToString, clsLogger.logMode._error)
 
         Finally
+            ' Keeps the mutex from being collected, and so let go, while the forms run.
+            GC.KeepAlive(app)
             'Access接続をクローズ
             dbAccess.close()
 

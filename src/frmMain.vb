@@ -94,11 +94,14 @@ Public Class frmMain
     End Sub
 
     Private Sub btnExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExcel.Click
-        Using frm As New frmExcelMaintenance()
-            Me.Hide()
-            frm.ShowDialog()
+        Try
+            Using frm As New frmExcelMaintenance()
+                Me.Hide()
+                frm.ShowDialog()
+            End Using
+        Finally
             Me.Show()
-        End Using
+        End Try
     End Sub
 
     Private Sub btnDictionary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDictionary.Click

@@ -317,6 +317,7 @@ Module modCommon
 
         ' A missing file counts as not open.
         If Not System.IO.File.Exists(p_str_fileName) Then
+            System.IO.File.Delete(l_str_tmp)
             IsOpen = False
         Else
             Try

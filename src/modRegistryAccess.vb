@@ -44,6 +44,7 @@ Module modRegistryAccess
             ' A missing value gives Nothing, and a numeric value is converted to its text form. A
             ' missing key also gives Nothing, so callers cannot tell the two cases apart.
             GetStringValue = CStr(v_regSubKey.GetValue(p_str_target))
+            v_regSubKey.Close()
         Else
             GetStringValue = Nothing
         End If
@@ -100,12 +101,13 @@ Module modRegistryAccess
             ' Passing a String writes a plain string (REG_SZ) value, replacing any existing value
             ' of that name.
             v_regSubKey.SetValue(p_str_target, p_str_value)
+            v_regSubKey.Close()
 
             ' True is set only after SetValue has returned.
             WriteStringValue = True
 
-        Catch ex As System.Security.SecurityException
-            ' Only SecurityException is caught here. The user sees the key path, the full
+        Catch ex As Exception When TypeOf ex Is System.Security.SecurityException OrElse TypeOf ex Is UnauthorizedAccessException
+            ' A missing right to the key is caught here. The user sees the key path, the full
             ' exception goes to the log, and the result stays False.
             MsgBox("レジストリへのアクセスに失敗しました。" + vbCrLf + "下記のレジストリに対する" + _
                    "アクセスや変更の権限が足りない可能性があります。" + vbCrLf + p_str_registoryPath, _
