@@ -98,11 +98,14 @@ Friend Module Ui
         Return rows
     End Function
 
-    Friend Sub OpenMenu(ByVal p_form As frmDataMaintenance, ByVal p_key As String)
-        p_form.tvItemTree.SelectedNode = Node(p_form, p_key)
+    Friend Function OpenMenu(ByVal p_form As frmDataMaintenance, ByVal p_key As String) As ComponentModel.CancelEventArgs
+        ' With no key, the menu opens on the tree as it stands.
+        If p_key IsNot Nothing Then p_form.tvItemTree.SelectedNode = Node(p_form, p_key)
+        Dim opening As New ComponentModel.CancelEventArgs()
         p_form.ctxMenu.GetType().GetMethod("OnOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(p_form.ctxMenu, {New ComponentModel.CancelEventArgs()})
-    End Sub
+            .Invoke(p_form.ctxMenu, {opening})
+        Return opening
+    End Function
 
     ''' <summary>
     ''' Answers the item definition dialog: fills it, then presses OK.
