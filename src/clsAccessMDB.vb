@@ -17,16 +17,16 @@ Public Class clsAccessMDB
     ''' The parameter is used as the Jet Data Source path. Nothing falls back to definition.mdb in
     ''' the config folder.
     ''' </summary>
-    Public Sub connect(Optional ByVal p_str_mdbPass As String = Nothing)
+    Public Sub connect(Optional ByVal p_str_mdbPath As String = Nothing)
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
 
-        If p_str_mdbPass Is Nothing Then
-            p_str_mdbPass = System.IO.Path.Combine(CG_APP_CONF_PATH, "definition.mdb")
+        If p_str_mdbPath Is Nothing Then
+            p_str_mdbPath = System.IO.Path.Combine(CG_APP_CONF_PATH, "definition.mdb")
         End If
         ' Each failure is logged and rethrown, so callers still see the original exception type.
         Try
             Dim connString As String = "Provider=Microsoft.Jet.OLEDB.4.0;"
-            connString &= "Data Source=" & p_str_mdbPass & ";"
+            connString &= "Data Source=" & p_str_mdbPath & ";"
             _connection = New OleDb.OleDbConnection
             _connection.ConnectionString = connString
             _connection.Open()

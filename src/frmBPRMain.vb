@@ -11,15 +11,15 @@ Public Class frmBPRMain
 
     Public Sub New()
         InitializeComponent()
-        AddHandler Me.MouseUp, AddressOf frmTest_MouseUp
-        AddHandler Me.MouseDown, AddressOf Form1_MouseDown
+        AddHandler Me.MouseUp, AddressOf frmBPRMain_MouseUp
+        AddHandler Me.MouseDown, AddressOf frmBPRMain_MouseDown
     End Sub
 
     ''' <summary>
     ''' e.X and e.Y are client coordinates, so moving the form by their change keeps the grabbed
     ''' point under the cursor. For example, press at (10,5) and move to (14,5) gives Left += 4.
     ''' </summary>
-    Private Sub Form1_MouseMove(ByVal sender As Object, _
+    Private Sub frmBPRMain_MouseMove(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.MouseEventArgs) Handles _
     Me.MouseMove
         '左ボタンが押されていない時は終了
@@ -34,14 +34,14 @@ Public Class frmBPRMain
         Me.Top += e.Y - mousePoint.Y
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmBPRMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         '左ボタンが押された位置を記憶する
         If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
             mousePoint = New Point(e.X, e.Y)
         End If
     End Sub
 
-    Private Sub frmTest_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmBPRMain_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         'ドラッグを終了する
         mousePoint = Point.Empty
     End Sub

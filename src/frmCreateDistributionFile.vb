@@ -151,8 +151,8 @@ Public Class frmCreateDistributionFile
         ' 127.
         Dim returnString As New System.Text.StringBuilder(128)
         Dim returnValue As String = String.Empty
-        Dim loopCount As Integer
-        loopCount = GetPrivateProfileString(p_str_ApplicationName, _
+        Dim copiedCount As Integer
+        copiedCount = GetPrivateProfileString(p_str_ApplicationName, _
                                     p_str_KeyName, _
                                     p_str_Default, _
                                     returnString, _
@@ -164,8 +164,8 @@ Public Class frmCreateDistributionFile
         ' Zero characters copied means an empty or missing value. The callers pass vbNullChar as
         ' the default, so a missing key also ends here and is returned as "0". For Count, that
         ' means no subjects.
-        If loopCount = 0 Then
-            Return loopCount.ToString()
+        If copiedCount = 0 Then
+            Return copiedCount.ToString()
         End If
 
         'コメント部分を削除
@@ -195,16 +195,16 @@ Public Class frmCreateDistributionFile
         ' set or Count is zero. CInt throws on a non-numeric Count.
         clsLogger.getInstance.WriteLog(Me.Name, "zGetEcfFileDefinition", Nothing, clsLogger.logMode._start)
 
-        Dim cg_wc As Integer
-        Dim cg_wk As String = txtGallery.Text
+        Dim cg_subjectCount As Integer
+        Dim cg_ecfPath As String = txtGallery.Text
         Dim cgByrFilePaths As String() = Nothing
         Dim cgBarCodes() As String = Nothing
-        If Not cg_wk = "" Then
-            Dim cg_count As String = getPrivateProfile("Subjects", "Count", vbNullChar, cg_wk)
-            cg_wc = CInt(cg_count)
-            For cg_Subjects_loop As Integer = 0 To cg_wc - 1
+        If Not cg_ecfPath = "" Then
+            Dim cg_count As String = getPrivateProfile("Subjects", "Count", vbNullChar, cg_ecfPath)
+            cg_subjectCount = CInt(cg_count)
+            For cg_Subjects_loop As Integer = 0 To cg_subjectCount - 1
                 ReDim Preserve cgBarCodes(cg_Subjects_loop)
-                Dim cg_subject As String = getPrivateProfile("Subjects", CStr(cg_Subjects_loop), vbNullChar, cg_wk)
+                Dim cg_subject As String = getPrivateProfile("Subjects", CStr(cg_Subjects_loop), vbNullChar, cg_ecfPath)
                 ' A leading dot is dropped, so ".X" becomes "X". That name is then the section
                 ' holding the subject's Path key.
                 If cg_subject.IndexOf(".") = 0 Then
@@ -215,7 +215,7 @@ Public Class frmCreateDistributionFile
             If Not IsNothing(cgBarCodes) Then
                 For indexer As Integer = 0 To cgBarCodes.Length - 1
                     ReDim Preserve cgByrFilePaths(indexer)
-                    cgByrFilePaths(indexer) = getPrivateProfile(cgBarCodes(indexer), "Path", vbNullChar, cg_wk)
+                    cgByrFilePaths(indexer) = getPrivateProfile(cgBarCodes(indexer), "Path", vbNullChar, cg_ecfPath)
                 Next
             End If
         End If
@@ -272,16 +272,16 @@ Public Class frmCreateDistributionFile
                   Path.Combine(CG_APP_WORK_PATH, "distributionInfo.xml"))
 
         '定義ファイル用ディレクトリ作成
-        Dim foopath As String = Path.Combine(CG_APP_WORK_PATH, "ConfigData") ' Configフォルダのパス
+        Dim configPath As String = Path.Combine(CG_APP_WORK_PATH, "ConfigData") ' Configフォルダのパス
 
-        Directory.CreateDirectory(foopath)
+        Directory.CreateDirectory(configPath)
 
         ' Only top-level files are copied, so distributionInfo.xml also ends up inside ConfigData.
         Dim cg_def_ColDefinitions As String() = Directory.GetFiles(CG_APP_CONF_PATH)
         Dim cg_ColDefinitions_newpath As String
 
         For Each cg_ColDefinition_path As String In cg_def_ColDefinitions
-            cg_ColDefinitions_newpath = Path.Combine(foopath, Path.GetFileName(cg_ColDefinition_path))
+            cg_ColDefinitions_newpath = Path.Combine(configPath, Path.GetFileName(cg_ColDefinition_path))
             File.Copy(cg_ColDefinition_path, cg_ColDefinitions_newpath)
         Next
 
@@ -322,21 +322,21 @@ Public Class frmCreateDistributionFile
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         Dim nowTime As DateTime
         Dim fileName As String
-        Dim distrubutionFileName As String
-        Dim populadFileName As String
+        Dim historyFileName As String
+        Dim outputFileName As String
         Dim declaredReturnBoolean As Boolean = False
         Try
             nowTime = Now
             fileName = nowTime.ToString("yyyyMMddHHmmss") + ".igb"
-            distrubutionFileName = Path.Combine(CG_APP_HISTORY_PATH, fileName)
+            historyFileName = Path.Combine(CG_APP_HISTORY_PATH, fileName)
             Directory.CreateDirectory(CG_APP_HISTORY_PATH)
 
             '拡張子によって作成するファイル名を変更する
             If Path.GetExtension(txtDistributionFile.Text) = String.Empty Then
-                populadFileName = txtDistributionFile.Text + ".igb"
+                outputFileName = txtDistributionFile.Text + ".igb"
                 txtDistributionFile.Text = txtDistributionFile.Text + ".igb"
             Else
-                populadFileName = txtDistributionFile.Text
+                outputFileName = txtDistributionFile.Text
             End If
 
             Try
@@ -345,7 +345,7 @@ Public Class frmCreateDistributionFile
                 Using _zip As New Ionic.Zip.ZipFile(Encoding.Default)
                     _zip.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
                     _zip.AddDirectory(CG_APP_WORK_PATH)
-                    _zip.Save(distrubutionFileName)
+                    _zip.Save(historyFileName)
                 End Using
             Catch ex2 As Exception
                 MsgBox("配布ファイル作成時にエラーが発生しました。" & vbCrLf & _
@@ -356,15 +356,15 @@ Public Class frmCreateDistributionFile
             End Try
             ' File.Copy does not overwrite. The destination is absent here only because
             ' zInputCheck deleted any existing file and removed its own probe file.
-            File.Copy(distrubutionFileName, populadFileName)
+            File.Copy(historyFileName, outputFileName)
         Catch ex As PathTooLongException
             MsgBox("指定されたファイル名ではパスが長すぎるため処理ができません。" & vbCrLf & _
                     "より階層の浅い別フォルダへの出力をお試しください。" & vbCrLf, , CG_DIALOG_TITLE_ERROR)
-            clsLogger.getInstance.WriteLog(Me.Name, "zCreateDistributionFile", ex.ToString, clsLogger.logMode._error)
+            clsLogger.getInstance.WriteLog(Me.Name, "zCompressFileOutput", ex.ToString, clsLogger.logMode._error)
             Return declaredReturnBoolean
         End Try
         declaredReturnBoolean = True
-        clsLogger.getInstance.WriteLog(Me.Name, "zCompressFileOutpt", Nothing, clsLogger.logMode._end)
+        clsLogger.getInstance.WriteLog(Me.Name, "zCompressFileOutput", Nothing, clsLogger.logMode._end)
         Return declaredReturnBoolean
     End Function
 
@@ -558,13 +558,13 @@ Public Class frmCreateDistributionFile
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         'ギャラリーデータ抽出
         Dim cgFileAttributes As FileAttributes
-        Dim cg_wc As Integer
+        Dim cg_subjectCount As Integer
         Dim cgByrFilePaths As String() = Nothing
         Dim cgBarCodes() As String = Nothing
         Dim result As Boolean = True
 
         Dim cgSbjFileName As String
-        Dim cg_wk As String = txtGallery.Text
+        Dim cg_ecfPath As String = txtGallery.Text
         Dim cgSbjFilePathSolidified As String
         Dim cgSbjFileWork As String
         Dim sbjCount As String
@@ -572,9 +572,9 @@ Public Class frmCreateDistributionFile
 
         Dim ecfFolder As String
         ecfFolder = Path.Combine(CG_APP_WORK_PATH, "Gallery")
-        If Not cg_wk = "" Then
-            cgSbjFileName = Path.Combine(ecfFolder, cg_wk.Substring((cg_wk.LastIndexOf("\") + 1)))
-            File.Copy(cg_wk, cgSbjFileName, True)
+        If Not cg_ecfPath = "" Then
+            cgSbjFileName = Path.Combine(ecfFolder, cg_ecfPath.Substring((cg_ecfPath.LastIndexOf("\") + 1)))
+            File.Copy(cg_ecfPath, cgSbjFileName, True)
             '属性変更
             cgFileAttributes = File.GetAttributes(cgSbjFileName)
             ' Read-only and hidden are cleared because the copy is rewritten with
@@ -589,8 +589,8 @@ Public Class frmCreateDistributionFile
             End If
 
             sbjCount = getPrivateProfile("Subjects", "Count", vbNullChar, cgSbjFileName)
-            cg_wc = CInt(sbjCount)
-            For cg_Subjects_loop As Integer = 0 To cg_wc - 1
+            cg_subjectCount = CInt(sbjCount)
+            For cg_Subjects_loop As Integer = 0 To cg_subjectCount - 1
                 cgSbjFilePath = getPrivateProfile("Subjects", CStr(cg_Subjects_loop), vbNullChar, cgSbjFileName)
                 If cgSbjFilePath.IndexOf(".") = 0 Then
                     cgSbjFilePath = cgSbjFilePath.Substring(1)
@@ -623,7 +623,7 @@ Public Class frmCreateDistributionFile
                         cgSbjFilePathSolidified = Path.Combine(ecfFolder, New FileInfo(cgSbjFileWork).Name)
                     Else
                         ' 同じフォルダにサブジェクトファイルがある場合に発生するパターン
-                        Dim cgEcf As New FileInfo(cg_wk)
+                        Dim cgEcf As New FileInfo(cg_ecfPath)
                         cgSbjFileWork = Path.Combine(cgEcf.DirectoryName, cgSbjFileWork)
                         cgSbjFilePathSolidified = Path.Combine(ecfFolder, New FileInfo(cgSbjFileWork).Name)
                     End If
@@ -678,7 +678,7 @@ Public Class frmCreateDistributionFile
 
     End Sub
 
-    Private Sub frxCreateDistributionFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCreateDistributionFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         GetDefaultSetting(Application.ProductName, Me.Name, txtCreater.Name, txtCreater)

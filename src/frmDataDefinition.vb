@@ -760,7 +760,7 @@ Public Class frmDataDefinition
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         Dim tmp_str_sql As String
         Dim i As Integer
-        Dim checkedCount As Integer
+        Dim int_length As Integer
         Dim str_inputCondition As String = ""
         Dim str_format As String = ""
         Dim int_DisplayOrder As Integer
@@ -771,7 +771,7 @@ Public Class frmDataDefinition
         Dim tmp_int_shapeID As Integer
         Dim tmp_int_pItem As Integer
 
-        checkedCount = 0
+        int_length = 0
         tmp_str_name = Trim(txtItemName.Text)
         tmp_str_type = CInt(ddlType.SelectedValue)
         ' If no radio is checked, the status falls through to Hide.
@@ -787,7 +787,7 @@ Public Class frmDataDefinition
 
         ' An empty length is treated as 0, which is saved as null.
         If Not String.Empty.Equals(txtLength.Text) Then
-            checkedCount = CInt(txtLength.Text)
+            int_length = CInt(txtLength.Text)
         End If
 
         '入力条件をチェックし取得する
@@ -834,7 +834,7 @@ Public Class frmDataDefinition
                           "," & IIf(String.Empty.Equals(tmp_str_status), "null", "'" & tmp_str_status & "'") & _
                           "," & IIf(String.Empty.Equals(str_inputCondition), "null", "'" & str_inputCondition & "'") & _
                           "," & IIf(String.Empty.Equals(str_format), "null", "'" & zSqlText(str_format) & "'") & _
-                          "," & IIf(checkedCount = 0, "null", checkedCount) & _
+                          "," & IIf(int_length = 0, "null", int_length) & _
                           "," & IIf(String.Empty.Equals(tmp_str_customdata), "null", "'" & zSqlText(tmp_str_customdata) & "'") & _
                           "," & IIf(String.Empty.Equals(txtDisplayOrder.Text), "null", int_DisplayOrder) & _
                            "," & IIf(Not (CStr(tmp_int_shapeID) = 0), CStr(tmp_int_shapeID), "null") & _
@@ -851,7 +851,7 @@ Public Class frmDataDefinition
                            ",    Attribute = '" & tmp_str_status & "' " & _
                            ",    InputCondition = " & IIf(String.Empty.Equals(str_inputCondition), "null", "'" & str_inputCondition & "'") & _
                            ",    Format = " & IIf(String.Empty.Equals(str_format), "null", "'" & zSqlText(str_format) & "'") & _
-                           ",    Length = " & IIf(checkedCount = 0, "null", checkedCount) & _
+                           ",    Length = " & IIf(int_length = 0, "null", int_length) & _
                            ",    CustomDataName = " & IIf(String.Empty.Equals(tmp_str_customdata), "null", "'" & zSqlText(tmp_str_customdata) & "'") & _
                            ",    DisplayOrder = " & int_DisplayOrder & _
                            " Where ShapeID = " & _int_shape_ID & " And ID = " & _int_item_ID

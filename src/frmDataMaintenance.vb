@@ -10,7 +10,7 @@ Public Class frmDataMaintenance
     Private Const _EXTEND_PAGE_ADD As String = "拡張タブ追加"
     Private _mustRefresh As Boolean = True
 
-    Private Sub frmItemMaintenance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmDataMaintenance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
 
         ' Events are suppressed while the drop-down lists are filled, so their

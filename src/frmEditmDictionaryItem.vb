@@ -20,7 +20,7 @@ Public Class frmEditmDictionaryItem
         clsLogger.getInstance().WriteLog(clsLogger.logMode._end)
     End Sub
 
-    Private Sub frEditmDictionaryItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEditmDictionaryItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         clsLogger.getInstance().WriteLog(clsLogger.logMode._start)
         _eventFlag = False
         ' Items(0) exists only when the query returned rows.

@@ -14,13 +14,13 @@ Public Class frmImportDistributionFile
     '* イベント
     '***************************************************************************
     '---------------------------------------------------------------------------------------
-    '       機能    : [btnRefference]クリックイベント。配布ファイル指定ダイアログを表示する
+    '       機能    : [btnReference]クリックイベント。配布ファイル指定ダイアログを表示する
     '       引数    : sender - イベント発生元
     '                 e      - イベント引数
     '       戻り値  : なし
     '       備考    : なし
     '---------------------------------------------------------------------------------------
-    Private Sub btnRefference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnReference.Click
+    Private Sub btnReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnReference.Click
         clsLogger.getInstance().WriteLog(clsLogger.logMode._start)
         Dim objOpenFileDialog As OpenFileDialog = New OpenFileDialog()
         Dim clsDistribution As clsDistributionFile
@@ -147,7 +147,7 @@ Public Class frmImportDistributionFile
     End Sub
 
     '------------------------------------------------------------------------------ 
-    '       機能    : txtDestributionFilePath_TextChanged 
+    '       機能    : txtDistributionFilePath_TextChanged 
     '                 ファイル名変更イベント（処理なし）
     '       引数    : sender  - テキストボックス 
     '                 e       - テキスト変更情報 
@@ -155,7 +155,7 @@ Public Class frmImportDistributionFile
     '       備考    : なし 
     '------------------------------------------------------------------------------ 
 
-    Private Sub txtDestributionFilePath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDistributionFilePath.TextChanged
+    Private Sub txtDistributionFilePath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDistributionFilePath.TextChanged
     End Sub
 
     '---------------------------------------------------------------------------------------
@@ -165,7 +165,7 @@ Public Class frmImportDistributionFile
     '       戻り値  : なし
     '       備考    : なし
     '---------------------------------------------------------------------------------------
-    Private Sub frmDefinitionImport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmImportDistributionFile_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         GetDefaultSetting(Application.ProductName, Me.Name, txtDistributionFilePath.Name, txtDistributionFilePath)
 

@@ -5,7 +5,7 @@ Imports Ionic.Zip
 ''' again when the dialog closes.
 ''' </summary>
 Public Class frmMain
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         '自画面を閉じる
         Me.Close()
