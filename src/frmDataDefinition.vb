@@ -132,7 +132,7 @@ Public Class frmDataDefinition
         ' IDs 5 and 6 are the conditions zInputCheck validates as numeric and date ranges, so only
         ' they open the range boxes.
         For inputCondition As Integer = 0 To chlInputBox.CheckedItems.Count - 1
-            If chlInputBox.CheckedItems(inputCondition).row("ID") = "5" Or chlInputBox.CheckedItems(inputCondition).row("ID") = "6" Then
+            If chlInputBox.CheckedItems(inputCondition).row("ID") = INPUT_CONDITION_NUMERIC_ERROR_BETWEEN Or chlInputBox.CheckedItems(inputCondition).row("ID") = INPUT_CONDITION_DATE_ERROR Then
                 txtInputConditionFrom.Enabled = True
                 txtInputConditionTo.Enabled = True
                 Exit For
@@ -183,13 +183,13 @@ Public Class frmDataDefinition
             chlInputBox.Enabled = True
         End If
         '選択したタイプによって制御を行う
-        If ddlType.SelectedValue.Equals(CStr(1)) Or ddlType.SelectedValue.Equals(CStr(8)) Or _
-            ddlType.SelectedValue.Equals(CStr(9)) Or ddlType.SelectedValue.Equals(CStr(18)) Or _
-            ddlType.SelectedValue.Equals(CStr(15)) Or ddlType.SelectedValue.Equals(CStr(7)) Then
+        If ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_LABEL)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_FRAME)) Or _
+            ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_PAGE)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_GENRE)) Or _
+            ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_PROCESS_INFO)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_COMMAND_BUTTON)) Then
             chlInputBox.Enabled = False
             txtLength.Enabled = False
-        ElseIf ddlType.SelectedValue.Equals(CStr(13)) Or ddlType.SelectedValue.Equals(CStr(14)) Or _
-        ddlType.SelectedValue.Equals(CStr(22)) Or ddlType.SelectedValue.Equals(CStr(23)) Then
+        ElseIf ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_CHECK_BOX)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_RADIO_BUTTON)) Or _
+        ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_CHECK_TEXT)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_RADIO_TEXT)) Then
             chlInputBox.Enabled = True
             txtLength.Enabled = False
         Else
@@ -206,7 +206,7 @@ Public Class frmDataDefinition
         End If
 
         'LIstタイプでDDであればリストは選択不能にする
-        If ddlType.SelectedValue.Equals(CStr(7)) And Not If(TryCast(_tvDataDefinition.SelectedNode.Tag, clsItem), New clsItem).IsDictionaryButton Then
+        If ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_COMMAND_BUTTON)) And Not If(TryCast(_tvDataDefinition.SelectedNode.Tag, clsItem), New clsItem).IsDictionaryButton Then
             dtgDataList.Enabled = False
         End If
         '核変数項目の場合一部の属性は固定とする
@@ -293,19 +293,19 @@ Public Class frmDataDefinition
 
         'データテーブル操作可能なタイプ以外は選択できないように無効扱いにする
         '初期こんぷうっ時点でやる
-        If ddlType.SelectedValue <> 3 And _
-            ddlType.SelectedValue <> 4 And _
-            ddlType.SelectedValue <> 5 And _
-            ddlType.SelectedValue <> 6 And _
-            ddlType.SelectedValue <> 7 And _
-            ddlType.SelectedValue <> 12 And _
-            ddlType.SelectedValue <> 14 And _
-            ddlType.SelectedValue <> 13 And _
-            ddlType.SelectedValue <> 19 And _
-            ddlType.SelectedValue <> 20 And _
-            ddlType.SelectedValue <> 21 And _
-            ddlType.SelectedValue <> 22 And _
-            ddlType.SelectedValue <> 23 Then
+        If ddlType.SelectedValue <> ITEM_TYPE_LIST_BOX And _
+            ddlType.SelectedValue <> ITEM_TYPE_COMBO_BOX And _
+            ddlType.SelectedValue <> ITEM_TYPE_RADIO_BUTTON And _
+            ddlType.SelectedValue <> ITEM_TYPE_CHECK_BOX And _
+            ddlType.SelectedValue <> ITEM_TYPE_COMMAND_BUTTON And _
+            ddlType.SelectedValue <> ITEM_TYPE_EXT_COMBO_BOX And _
+            ddlType.SelectedValue <> ITEM_TYPE_EXT_RADIO_BUTTON And _
+            ddlType.SelectedValue <> ITEM_TYPE_EXT_CHECK_BOX And _
+            ddlType.SelectedValue <> ITEM_TYPE_DROPDOWN_LIST And _
+            ddlType.SelectedValue <> ITEM_TYPE_MULTI And _
+            ddlType.SelectedValue <> ITEM_TYPE_LIST_BOX_SINGLE And _
+            ddlType.SelectedValue <> ITEM_TYPE_EXT_CHECK_TEXT And _
+            ddlType.SelectedValue <> ITEM_TYPE_EXT_RADIO_TEXT Then
             dtgDataList.Enabled = False
             dtgDataList(0, 0).Style.BackColor = dtgDataList.BackgroundColor
             dtgDataList.GridColor = dtgDataList.BackgroundColor
@@ -358,18 +358,18 @@ Public Class frmDataDefinition
         ' allows codes 10 to 14 and 22 to 23, and the default excludes 10 to 14.
         If _ext_item_type = extendItemType.Page Then
             'ページ追加によるアドは「test」のみできる仕様
-            tmp_str_addsql = " where int(sub.subcode) = " & CStr(9)
+            tmp_str_addsql = " where int(sub.subcode) = " & CStr(ITEM_TYPE_PAGE)
         ElseIf _ext_item_type = extendItemType.Genre Then
             '項目追加によるアド時は「項目名のみ」のみできる仕様
-            tmp_str_addsql = " where int(sub.subcode) = " & CStr(18)
+            tmp_str_addsql = " where int(sub.subcode) = " & CStr(ITEM_TYPE_EXT_GENRE)
         ElseIf _ext_item_type = extendItemType.Item Then
             '項目追加によるアド時はcheckboxやcomboboxなどの選択項目は追加できない仕様
-            tmp_str_addsql = " where (int(sub.subcode) between " & CStr(10) & " and " & CStr(14) & _
-                                                    ") or (int(sub.subcode) between " & CStr(22) & _
-                                                    " and " & CStr(23) & ")"
+            tmp_str_addsql = " where (int(sub.subcode) between " & CStr(ITEM_TYPE_EXT_TEXT) & " and " & CStr(ITEM_TYPE_EXT_RADIO_BUTTON) & _
+                                                    ") or (int(sub.subcode) between " & CStr(ITEM_TYPE_EXT_CHECK_TEXT) & _
+                                                    " and " & CStr(ITEM_TYPE_EXT_RADIO_TEXT) & ")"
         Else
             '選択項目は「listbox」のみの選択はできず、「roplist,combobox」のいずれかのみ選択するロジックに変更
-            tmp_str_addsql = " where not int(sub.subcode) between " & CStr(10) & " and " & CStr(14)
+            tmp_str_addsql = " where not int(sub.subcode) between " & CStr(ITEM_TYPE_EXT_TEXT) & " and " & CStr(ITEM_TYPE_EXT_RADIO_BUTTON)
         End If
 
         tmp_str_sql = " select * from " & _
@@ -452,10 +452,10 @@ Public Class frmDataDefinition
                         End If
                         ' Type is read without a null check, so the row must carry one. Types 9
                         ' and 18 each lock two status buttons.
-                        If tmp_odr_item.GetInt32(tmp_odr_item.GetOrdinal("Type")) = 9 Then
+                        If tmp_odr_item.GetInt32(tmp_odr_item.GetOrdinal("Type")) = ITEM_TYPE_PAGE Then
                             rbDisable.Enabled = False
                             rbDisplay.Enabled = False
-                        ElseIf tmp_odr_item.GetInt32(tmp_odr_item.GetOrdinal("Type")) = 18 Then
+                        ElseIf tmp_odr_item.GetInt32(tmp_odr_item.GetOrdinal("Type")) = ITEM_TYPE_EXT_GENRE Then
                             rbDisable.Enabled = False
                             rbHide.Enabled = False
                         End If
@@ -598,13 +598,13 @@ Public Class frmDataDefinition
         '入力条件に日付指定がある場合書式を立替えて有効性を確認する
         For i = 0 To chlInputBox.Items.Count - 1
             If chlInputBox.GetItemChecked(i) Then
-                If "6".Equals(chlInputBox.Items(i).row("ID")) Then
+                If INPUT_CONDITION_DATE_ERROR.Equals(chlInputBox.Items(i).row("ID")) Then
                     ' zDateFormatCheck shows its own message, so a failure just returns here.
                     If Not zDateFormatCheck(txtInputConditionFrom.Text) Then Return False
                     If Not zDateFormatCheck(txtInputConditionTo.Text) Then Return False
                 End If
                 '入力条件に数値入力エラーがある場合テキストボックスの中身をチェックし数値チェックを行う
-                If "5".Equals(chlInputBox.Items(i).row("ID")) Then
+                If INPUT_CONDITION_NUMERIC_ERROR_BETWEEN.Equals(chlInputBox.Items(i).row("ID")) Then
                     ' Both ends must parse as Long. An empty box fails.
                     If Not Long.TryParse(txtInputConditionFrom.Text, tmp_int_from) Or _
                         Not Long.TryParse(txtInputConditionTo.Text, tmp_int_to) Then
@@ -650,7 +650,7 @@ Public Class frmDataDefinition
         'chlでチェックされていれば入力数をカウントアップする
         For i = 0 To chlInputBox.CheckedItems.Count - 1
             tmp_str_tmp = chlInputBox.CheckedItems(i).row("ID")
-            If Not tmp_str_tmp.Equals("1") And Not tmp_str_tmp.Equals("3") Then
+            If Not tmp_str_tmp.Equals(INPUT_CONDITION_MUST) And Not tmp_str_tmp.Equals(INPUT_CONDITION_DUPLICATION) Then
                 tmp_arr_exclution.Add(chlInputBox.CheckedItems(i).Row("NAME"))
             End If
         Next
@@ -667,12 +667,12 @@ Public Class frmDataDefinition
 
         '選択項目タイプに応じた入力内容の大抵をチェック
         'データテーブルが1件未満で「1項目目」が空白であればエラー
-        If (ddlType.SelectedValue = 13 Or _
-           ddlType.SelectedValue = 12 Or _
-           ddlType.SelectedValue = 14 Or _
-           ddlType.SelectedValue = 5 Or _
-           ddlType.SelectedValue = 6 Or _
-           ddlType.SelectedValue = 4) _
+        If (ddlType.SelectedValue = ITEM_TYPE_EXT_CHECK_BOX Or _
+           ddlType.SelectedValue = ITEM_TYPE_EXT_COMBO_BOX Or _
+           ddlType.SelectedValue = ITEM_TYPE_EXT_RADIO_BUTTON Or _
+           ddlType.SelectedValue = ITEM_TYPE_RADIO_BUTTON Or _
+           ddlType.SelectedValue = ITEM_TYPE_CHECK_BOX Or _
+           ddlType.SelectedValue = ITEM_TYPE_COMBO_BOX) _
             AndAlso dtgDataList.RowCount = 1 _
             AndAlso CStr(dtgDataList(0, 0).Value) Is Nothing Then
             MsgBox("1件以上の有効のデータリストを設定してください。", MsgBoxStyle.Exclamation, CG_DIALOG_TITLE_WARNING)
@@ -942,7 +942,7 @@ Public Class frmDataDefinition
         ' still runs.
         If _eventFlg Then
             '変更操作されたもの自体がデータ重複検索エラーであればエラー
-            If chlInputBox.Items(e.Index).row("ID").Equals("3") Then
+            If chlInputBox.Items(e.Index).row("ID").Equals(INPUT_CONDITION_DUPLICATION) Then
                 MsgBox("データ重複エラーのチェックは変更できません。", MsgBoxStyle.Exclamation, CG_DIALOG_TITLE_WARNING)
                 ' Assigning CurrentValue back to NewValue cancels the toggle.
                 e.NewValue = e.CurrentValue
@@ -950,10 +950,10 @@ Public Class frmDataDefinition
             End If
 
             '既にリスト内に存在している入力エラー条件以外で操作した項目がcombo,check,rolioであれば複数の操作は行えない
-            If Not chlInputBox.Items(e.Index).row("ID").Equals("1") _
-                AndAlso (ddlType.SelectedValue.Equals(CStr(13)) Or _
-                         ddlType.SelectedValue.Equals(CStr(12)) Or _
-                         ddlType.SelectedValue.Equals(CStr(14))) Then
+            If Not chlInputBox.Items(e.Index).row("ID").Equals(INPUT_CONDITION_MUST) _
+                AndAlso (ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_CHECK_BOX)) Or _
+                         ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_COMBO_BOX)) Or _
+                         ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_RADIO_BUTTON))) Then
                 MsgBox("チェックボックス、コンボボックス、ラジオボタンの場合は入力必須のチェック以外変更できません。", MsgBoxStyle.Exclamation, CG_DIALOG_TITLE_WARNING)
                 e.NewValue = e.CurrentValue
                 Exit Sub
@@ -963,11 +963,11 @@ Public Class frmDataDefinition
             ' item being toggled. Only a change to checked is counted, so unchecking is never
             ' blocked here.
             If e.NewValue = CheckState.Checked Then
-                If Not chlInputBox.Items(e.Index).row("ID").Equals("1") _
-                        And Not chlInputBox.Items(e.Index).row("ID").Equals("3") Then
+                If Not chlInputBox.Items(e.Index).row("ID").Equals(INPUT_CONDITION_MUST) _
+                        And Not chlInputBox.Items(e.Index).row("ID").Equals(INPUT_CONDITION_DUPLICATION) Then
                     For i = 0 To chlInputBox.CheckedItems.Count - 1
-                        If Not chlInputBox.CheckedItems(i).row("ID").Equals("1") _
-                            And Not chlInputBox.CheckedItems(i).row("ID").Equals("3") Then
+                        If Not chlInputBox.CheckedItems(i).row("ID").Equals(INPUT_CONDITION_MUST) _
+                            And Not chlInputBox.CheckedItems(i).row("ID").Equals(INPUT_CONDITION_DUPLICATION) Then
                             count_checked = count_checked + 1
                         End If
                     Next
@@ -988,7 +988,7 @@ Public Class frmDataDefinition
             value = chlInputBox.Items(i).row("ID")
             '今回選択された項目が文字または数字エラーの場合は他の項目が既に選択されてるかを取得し
             '開始条件、終了条件を操作可能にする
-            If value.Equals("5") Or value.Equals("6") Then
+            If value.Equals(INPUT_CONDITION_NUMERIC_ERROR_BETWEEN) Or value.Equals(INPUT_CONDITION_DATE_ERROR) Then
                 If value.Equals(chlInputBox.Items(e.Index).row("ID")) And _
                     e.NewValue = CheckState.Checked Then
                     flg = True
@@ -1025,20 +1025,19 @@ Public Class frmDataDefinition
 
             ' Non-list types lose their rows and get the hidden look. List types get back the
             ' colors saved in Load.
-            If ddlType.SelectedValue <> 3 And _
-                ddlType.SelectedValue <> 4 And _
-                ddlType.SelectedValue <> 5 And _
-                ddlType.SelectedValue <> 6 And _
-                ddlType.SelectedValue <> 7 And _
-                ddlType.SelectedValue <> 12 And _
-                ddlType.SelectedValue <> 14 And _
-                ddlType.SelectedValue <> 13 And _
-                ddlType.SelectedValue <> 19 And _
-                ddlType.SelectedValue <> 21 And _
-                ddlType.SelectedValue <> 20 And _
-                ddlType.SelectedValue <> 22 And _
-                ddlType.SelectedValue <> 19 And _
-                ddlType.SelectedValue <> 23 Then
+            If ddlType.SelectedValue <> ITEM_TYPE_LIST_BOX And _
+                ddlType.SelectedValue <> ITEM_TYPE_COMBO_BOX And _
+                ddlType.SelectedValue <> ITEM_TYPE_RADIO_BUTTON And _
+                ddlType.SelectedValue <> ITEM_TYPE_CHECK_BOX And _
+                ddlType.SelectedValue <> ITEM_TYPE_COMMAND_BUTTON And _
+                ddlType.SelectedValue <> ITEM_TYPE_EXT_COMBO_BOX And _
+                ddlType.SelectedValue <> ITEM_TYPE_EXT_RADIO_BUTTON And _
+                ddlType.SelectedValue <> ITEM_TYPE_EXT_CHECK_BOX And _
+                ddlType.SelectedValue <> ITEM_TYPE_DROPDOWN_LIST And _
+                ddlType.SelectedValue <> ITEM_TYPE_LIST_BOX_SINGLE And _
+                ddlType.SelectedValue <> ITEM_TYPE_MULTI And _
+                ddlType.SelectedValue <> ITEM_TYPE_EXT_CHECK_TEXT And _
+                ddlType.SelectedValue <> ITEM_TYPE_EXT_RADIO_TEXT Then
                 'table選択いじょうでないことを確認し行と行の削除、および選択不能にする
                 dtgDataList.Rows.Clear()
                 dtgDataList.Enabled = False
@@ -1052,9 +1051,9 @@ Public Class frmDataDefinition
 
             ' For these types the custom data name is cleared and locked. Other types reopen it
             ' only in add mode.
-            If ddlType.SelectedValue.Equals(CStr(18)) Or ddlType.SelectedValue.Equals(CStr(9)) Or _
-                ddlType.SelectedValue.Equals(CStr(8)) Or ddlType.SelectedValue.Equals(CStr(7)) Or _
-                ddlType.SelectedValue.Equals(CStr(1)) Then
+            If ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_EXT_GENRE)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_PAGE)) Or _
+                ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_FRAME)) Or ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_COMMAND_BUTTON)) Or _
+                ddlType.SelectedValue.Equals(CStr(ITEM_TYPE_LABEL)) Then
                 txtCustomData.Enabled = False
                 txtCustomData.Text = String.Empty
             Else
@@ -1066,12 +1065,12 @@ Public Class frmDataDefinition
             End If
 
             'numberであればlength　stringであれば選択可能いずれでもない場合押下不能
-            If ddlType.SelectedValue = 13 Or ddlType.SelectedValue = 14 Or _
-                ddlType.SelectedValue = 22 Or ddlType.SelectedValue = 23 Then
+            If ddlType.SelectedValue = ITEM_TYPE_EXT_CHECK_BOX Or ddlType.SelectedValue = ITEM_TYPE_EXT_RADIO_BUTTON Or _
+                ddlType.SelectedValue = ITEM_TYPE_EXT_CHECK_TEXT Or ddlType.SelectedValue = ITEM_TYPE_EXT_RADIO_TEXT Then
                 txtLength.Enabled = False
                 txtLength.Text = CStr(0)
-            ElseIf ddlType.SelectedValue = 12 Or ddlType.SelectedValue = 11 Or _
-            ddlType.SelectedValue = 10 Then
+            ElseIf ddlType.SelectedValue = ITEM_TYPE_EXT_COMBO_BOX Or ddlType.SelectedValue = ITEM_TYPE_EXT_MULTI_LINE_TEXT Or _
+            ddlType.SelectedValue = ITEM_TYPE_EXT_TEXT Then
                 txtLength.Enabled = True
             End If
         End If

@@ -337,11 +337,11 @@ Public Class frmDataMaintenance
                 ' TYPE is compared as a string here. A type 9 node offers to add a genre and to
                 ' delete, and a type 18 node offers to add an item and to delete. Any other
                 ' extension node offers delete only.
-                If CStr(9).Equals(s_type) Then
+                If CStr(ITEM_TYPE_PAGE).Equals(s_type) Then
                     ctmNew.Text = _EXTEND_GENRE_ADD
                     ctmNew.Visible = True
                     ctmDelete.Visible = True
-                ElseIf CStr(18).Equals(s_type) Then
+                ElseIf CStr(ITEM_TYPE_EXT_GENRE).Equals(s_type) Then
                     ctmNew.Text = _EXTEND_ITEM_ADD
                     ctmNew.Visible = True
                     ctmDelete.Visible = True
@@ -383,9 +383,9 @@ Public Class frmDataMaintenance
                     s_type = CType(tvItemTree.SelectedNode.Tag, clsItem).TYPE
                     ' This is the node's own kind. Type 9 opens as Page and type 18 as Genre,
                     ' which is one level above what ctmNew adds beneath them.
-                    If s_type.Equals(CStr(9)) Then
+                    If s_type.Equals(CStr(ITEM_TYPE_PAGE)) Then
                         clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Page)
-                    ElseIf s_type.Equals(CStr(18)) Then
+                    ElseIf s_type.Equals(CStr(ITEM_TYPE_EXT_GENRE)) Then
                         clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Genre)
                     Else
                         clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Item)
@@ -443,9 +443,9 @@ Public Class frmDataMaintenance
 
             If IsExtItemNode(tvItemTree.SelectedNode, True) = True Then
                 s_type = CType(tvItemTree.SelectedNode.Tag, clsItem).TYPE
-                If s_type.Equals(CStr(9)) Then
+                If s_type.Equals(CStr(ITEM_TYPE_PAGE)) Then
                     clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Page)
-                ElseIf s_type.Equals(CStr(18)) Then
+                ElseIf s_type.Equals(CStr(ITEM_TYPE_EXT_GENRE)) Then
                     clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Genre)
                 Else
                     clsFrmDataDefinition.SetAddExtendItemType(frmDataDefinition.extendItemType.Item)
@@ -532,7 +532,7 @@ Public Class frmDataMaintenance
 
         ' Types 18 and 9 get a stronger warning because their child elements are deleted with
         ' them.
-        If p_item.TYPE = 18 Or p_item.TYPE = 9 Then
+        If p_item.TYPE = ITEM_TYPE_EXT_GENRE Or p_item.TYPE = ITEM_TYPE_PAGE Then
             If MsgBox("「" & p_str_title & "」を削除すると下位の要素も削除されます。" & vbCrLf & "削除しますか？", MsgBoxStyle.OkCancel, CG_DIALOG_TITLE_INFORMATION) = MsgBoxResult.Ok Then
                 ' Rows are deleted from the database first. The node is then removed from the tree
                 ' directly, without a rebuild.
@@ -635,8 +635,8 @@ Public Class frmDataMaintenance
     End Sub
 
     Private Sub tvItemTree_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvItemTree.KeyDown
-        ' Key value 116 is Keys.F5. It reconnects to the database and forces a full rebuild.
-        If e.KeyValue = 116 Then '5がついても反応
+        ' F5 reconnects to the database and forces a full rebuild.
+        If e.KeyValue = Keys.F5 Then '5がついても反応
             dbAccess.close()
             dbAccess.connect(Nothing)
             zCreateTree(True)

@@ -117,8 +117,8 @@ Module modCommon
             IsExtItemNode = False
             ' An item of type 9 whose name starts with EXTITEM, in any case, counts as an external
             ' item.
-            If l_cls_item.TYPE = 9 AndAlso l_cls_item.Name.Length >= 5 Then
-                If "EXTITEM".Equals(UCase(Left(l_cls_item.Name, 7))) Then
+            If l_cls_item.TYPE = ITEM_TYPE_PAGE AndAlso l_cls_item.Name.Length >= 5 Then
+                If EXTENT_ITEM_COMMON_NAME.Equals(UCase(Left(l_cls_item.Name, 7))) Then
                     IsExtItemNode = True
                 End If
             End If

@@ -36,7 +36,7 @@ Module modDBConst
     Public Const ITEM_TYPE_COMBO_BOX As Integer = 4
     Public Const ITEM_TYPE_RADIO_BUTTON As Integer = 5
     Public Const ITEM_TYPE_CHECK_BOX As Integer = 6
-    Public Const ITEM_TYPE_COMMAND_BUTOON As Integer = 7
+    Public Const ITEM_TYPE_COMMAND_BUTTON As Integer = 7
     Public Const ITEM_TYPE_FRAME As Integer = 8
     Public Const ITEM_TYPE_PAGE As Integer = 9
     Public Const ITEM_TYPE_EXT_TEXT As Integer = 10
@@ -65,7 +65,7 @@ Module modDBConst
     Public Const ITEM_TYPE_NAME_COMBO_BOX As String = "コンボボックス"
     Public Const ITEM_TYPE_NAME_RADIO_BUTTON As String = "ラジオボタン"
     Public Const ITEM_TYPE_NAME_CHECK_BOX As String = "チェックボックス"
-    Public Const ITEM_TYPE_NAME_COMMAND_BUTOON As String = "コマンドボタン"
+    Public Const ITEM_TYPE_NAME_COMMAND_BUTTON As String = "コマンドボタン"
     Public Const ITEM_TYPE_NAME_FRAME As String = "フレーム"
     Public Const ITEM_TYPE_NAME_PAGE As String = "ページ"
     Public Const ITEM_TYPE_NAME_EXT_TEXT As String = "拡張項目テキスト"
@@ -91,7 +91,7 @@ Module modDBConst
     ''' </summary>
     Public Const INPUT_CONDITION_NUMERIC As String = "2"
     Public Const INPUT_CONDITION_DUPLICATION As String = "3"
-    Public Const INUT_CONDITION_ALP_NUMERIC As String = "4"
+    Public Const INPUT_CONDITION_ALP_NUMERIC As String = "4"
     Public Const INPUT_CONDITION_NUMERIC_ERROR_BETWEEN As String = "5"
     Public Const INPUT_CONDITION_DATE_ERROR As String = "6"
     Public Const INPUT_CONDITION_ALP_NUMERIC_SIGN As String = "7"
