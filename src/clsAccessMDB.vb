@@ -7,7 +7,7 @@ Public Class clsAccessMDB
     ''' <summary>
     ''' Default database path; connect builds its own default and does not read this field.
     ''' </summary>
-    Private _mdb_path As String = System.IO.Path.Combine(CG_APP_CONF_PATH, "definition.mdb")
+    Private _mdb_path As String = System.IO.Path.Combine(CG_APP_CONF_PATH, CG_DEFINITION_FILE)
 
     Public Function getConnection() As OleDb.OleDbConnection
         Return _connection
@@ -21,7 +21,7 @@ Public Class clsAccessMDB
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
 
         If p_str_mdbPath Is Nothing Then
-            p_str_mdbPath = System.IO.Path.Combine(CG_APP_CONF_PATH, "definition.mdb")
+            p_str_mdbPath = System.IO.Path.Combine(CG_APP_CONF_PATH, CG_DEFINITION_FILE)
         End If
         ' Each failure is logged and rethrown, so callers still see the original exception type.
         Try

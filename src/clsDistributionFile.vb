@@ -53,7 +53,7 @@ Public Class clsDistributionFile
                 For i As Integer = 0 To zip.Count - 1
 
                     ' The match is exact and case-sensitive, at the archive root only.
-                    If zip.Item(i).FileName = "distributionInfo.xml" Then
+                    If zip.Item(i).FileName = CG_DISTRIBUTION_INFO_FILE Then
                         zip.Item(i).Extract(CG_APP_WORK_PATH)
                         Exit For
                     End If
@@ -61,7 +61,7 @@ Public Class clsDistributionFile
                 Next
             End Using
             ' Built from this path whether or not a matching entry was found.
-            Me._distributionInfo = New clsDistributionInfo(System.IO.Path.Combine(CG_APP_WORK_PATH, "distributionInfo.xml"))
+            Me._distributionInfo = New clsDistributionInfo(System.IO.Path.Combine(CG_APP_WORK_PATH, CG_DISTRIBUTION_INFO_FILE))
         End If
         Return _distributionInfo
     End Function
@@ -93,7 +93,7 @@ Public Class clsDistributionFile
                 System.Threading.Thread.Sleep(100)
                 ' The version is stamped into the extracted copy, before it replaces the live
                 ' config folder.
-                dbAccess.connect(System.IO.Path.Combine(System.IO.Path.Combine(CG_APP_WORK_PATH, "ConfigData"), "definition.mdb"))
+                dbAccess.connect(System.IO.Path.Combine(System.IO.Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME), CG_DEFINITION_FILE))
                 dbAccess.executeQuery("update subcode set value3='" & CG_PRODUCT_VERSION & "',value4='" & CG_BUILD_NO & "' where Code = 'LOCALIZE' and SubCode = '1020'")
                 ' The database must be closed before the copy, or its file stays locked.
                 dbAccess.close()
@@ -101,7 +101,7 @@ Public Class clsDistributionFile
                 ' Old config files are removed so that files missing from the archive do not
                 ' remain.
                 CleanDirectory(CG_APP_CONF_PATH)
-                My.Computer.FileSystem.CopyDirectory(System.IO.Path.Combine(CG_APP_WORK_PATH, "ConfigData"), CG_APP_CONF_PATH, True)
+                My.Computer.FileSystem.CopyDirectory(System.IO.Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME), CG_APP_CONF_PATH, True)
             End Using
             result = True
         End If

@@ -20,16 +20,16 @@ Public Class clsDistributionInfo
         If File.Exists(p_str_filePath) Then
 
             xmlDoc = xmlUtil.GetXmlDocument(p_str_filePath)
-            zSetVersion(xmlUtil.GetElementValues(xmlDoc, "version")(0))
+            zSetVersion(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_VERSION)(0))
             ' targetFolder holds the createdate text and is passed straight to zSetCreateDate.
-            targetFolder = xmlUtil.GetElementValues(xmlDoc, "createdate")(0)
+            targetFolder = xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CREATE_DATE)(0)
             zSetCreateDate(targetFolder)
-            zSetCreator(xmlUtil.GetElementValues(xmlDoc, "creator")(0))
-            zSetComment(xmlUtil.GetElementValues(xmlDoc, "comment")(0))
+            zSetCreator(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CREATOR)(0))
+            zSetComment(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_COMMENT)(0))
             ' The configdata element supplies DistributionFolder.
-            zSetDistributionFolder(xmlUtil.GetElementValues(xmlDoc, "configdata")(0))
-            zSetTemplate(xmlUtil.GetElementValues(xmlDoc, "template")(0))
-            zSetGallery(xmlUtil.GetElementValues(xmlDoc, "gallery")(0))
+            zSetDistributionFolder(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CONFIGDATA)(0))
+            zSetTemplate(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_TEMPLATE)(0))
+            zSetGallery(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_GALLERY)(0))
         Else
             Throw New Exception("システムエラー:distributionInfo.xmlが見つかりません。")
         End If

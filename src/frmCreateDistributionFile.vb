@@ -91,7 +91,7 @@ Public Class frmCreateDistributionFile
 
         Dim configFile As XmlTextWriter = Nothing
         Try
-            configFileName = Path.Combine(CG_APP_CONF_PATH, "distributionInfo.xml")
+            configFileName = Path.Combine(CG_APP_CONF_PATH, CG_DISTRIBUTION_INFO_FILE)
             ' File.Delete raises nothing when the file is absent, so the first run passes.
             File.Delete(configFileName)
 
@@ -101,14 +101,14 @@ Public Class frmCreateDistributionFile
             configFile.Formatting = Formatting.Indented
 
             configFile.WriteStartDocument()
-            configFile.WriteStartElement("ProDM_CONFIG")
-            configFile.WriteElementString("version", CG_APP_VERSION)
-            configFile.WriteElementString("createdate", createDateStr)
-            configFile.WriteElementString("creator", user)
-            configFile.WriteElementString("comment", comment)
-            configFile.WriteElementString("configdata", configData)
-            configFile.WriteElementString("template", template)
-            configFile.WriteElementString("gallery", gallery)
+            configFile.WriteStartElement(CG_DISTRIBUTION_TAG_ROOT)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_VERSION, CG_APP_VERSION)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_CREATE_DATE, createDateStr)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_CREATOR, user)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_COMMENT, comment)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_CONFIGDATA, configData)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_TEMPLATE, template)
+            configFile.WriteElementString(CG_DISTRIBUTION_TAG_GALLERY, gallery)
             configFile.WriteEndElement()
 
             declaredReturnBoolean = True
@@ -200,11 +200,11 @@ Public Class frmCreateDistributionFile
         Dim cgByrFilePaths As String() = Nothing
         Dim cgBarCodes() As String = Nothing
         If Not cg_ecfPath = "" Then
-            Dim cg_count As String = getPrivateProfile("Subjects", "Count", vbNullChar, cg_ecfPath)
+            Dim cg_count As String = getPrivateProfile(CG_GARTEDOR_ECF_SUBJECT, CG_GARTEDOR_ECF_SUBJECT_COUNT, vbNullChar, cg_ecfPath)
             cg_subjectCount = CInt(cg_count)
             For cg_Subjects_loop As Integer = 0 To cg_subjectCount - 1
                 ReDim Preserve cgBarCodes(cg_Subjects_loop)
-                Dim cg_subject As String = getPrivateProfile("Subjects", CStr(cg_Subjects_loop), vbNullChar, cg_ecfPath)
+                Dim cg_subject As String = getPrivateProfile(CG_GARTEDOR_ECF_SUBJECT, CStr(cg_Subjects_loop), vbNullChar, cg_ecfPath)
                 ' A leading dot is dropped, so ".X" becomes "X". That name is then the section
                 ' holding the subject's Path key.
                 If cg_subject.IndexOf(".") = 0 Then
@@ -215,7 +215,7 @@ Public Class frmCreateDistributionFile
             If Not IsNothing(cgBarCodes) Then
                 For indexer As Integer = 0 To cgBarCodes.Length - 1
                     ReDim Preserve cgByrFilePaths(indexer)
-                    cgByrFilePaths(indexer) = getPrivateProfile(cgBarCodes(indexer), "Path", vbNullChar, cg_ecfPath)
+                    cgByrFilePaths(indexer) = getPrivateProfile(cgBarCodes(indexer), CG_GARTEDOR_ECF_SUBJECT_PATH, vbNullChar, cg_ecfPath)
                 Next
             End If
         End If
@@ -268,11 +268,11 @@ Public Class frmCreateDistributionFile
         Directory.CreateDirectory(CG_APP_WORK_PATH)
 
         'セットアップ情報作成
-        File.Copy(Path.Combine(CG_APP_CONF_PATH, "distributionInfo.xml"), _
-                  Path.Combine(CG_APP_WORK_PATH, "distributionInfo.xml"))
+        File.Copy(Path.Combine(CG_APP_CONF_PATH, CG_DISTRIBUTION_INFO_FILE), _
+                  Path.Combine(CG_APP_WORK_PATH, CG_DISTRIBUTION_INFO_FILE))
 
         '定義ファイル用ディレクトリ作成
-        Dim configPath As String = Path.Combine(CG_APP_WORK_PATH, "ConfigData") ' Configフォルダのパス
+        Dim configPath As String = Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME) ' Configフォルダのパス
 
         Directory.CreateDirectory(configPath)
 
@@ -288,7 +288,7 @@ Public Class frmCreateDistributionFile
         'テンプレートコピー
         Dim templatespath As String
         Dim template_path As String
-        templatespath = Path.Combine(CG_APP_WORK_PATH, "Template")
+        templatespath = Path.Combine(CG_APP_WORK_PATH, CG_TEMPLATE_DIR_NAME)
         ' Template is created even when no template is given, so the archive always has that
         ' folder.
         Directory.CreateDirectory(templatespath)
@@ -300,7 +300,7 @@ Public Class frmCreateDistributionFile
 
         'ギャラリー用ディレクトリ作成
         Dim gallerypath As String
-        gallerypath = Path.Combine(CG_APP_WORK_PATH, "Gallery")
+        gallerypath = Path.Combine(CG_APP_WORK_PATH, CG_GALLERY_DIR_NAME)
 
         ' Must exist before zGalleryCopyToWork, which copies the collection into it.
         Directory.CreateDirectory(gallerypath)
@@ -327,14 +327,14 @@ Public Class frmCreateDistributionFile
         Dim declaredReturnBoolean As Boolean = False
         Try
             nowTime = Now
-            fileName = nowTime.ToString("yyyyMMddHHmmss") + ".igb"
+            fileName = nowTime.ToString("yyyyMMddHHmmss") + CG_COMPRESS_FILE_EXTENSION
             historyFileName = Path.Combine(CG_APP_HISTORY_PATH, fileName)
             Directory.CreateDirectory(CG_APP_HISTORY_PATH)
 
             '拡張子によって作成するファイル名を変更する
             If Path.GetExtension(txtDistributionFile.Text) = String.Empty Then
-                outputFileName = txtDistributionFile.Text + ".igb"
-                txtDistributionFile.Text = txtDistributionFile.Text + ".igb"
+                outputFileName = txtDistributionFile.Text + CG_COMPRESS_FILE_EXTENSION
+                txtDistributionFile.Text = txtDistributionFile.Text + CG_COMPRESS_FILE_EXTENSION
             Else
                 outputFileName = txtDistributionFile.Text
             End If
@@ -443,7 +443,7 @@ Public Class frmCreateDistributionFile
         End If
         ' A name without an extension is written with ".igb", so that is the file checked below.
         If Path.GetExtension(txtDistributionFile.Text) = String.Empty Then
-            txtDistributionFile.Text = txtDistributionFile.Text + ".igb"
+            txtDistributionFile.Text = txtDistributionFile.Text + CG_COMPRESS_FILE_EXTENSION
         End If
 
         If Not txtGallery.Text = String.Empty Then
@@ -571,7 +571,7 @@ Public Class frmCreateDistributionFile
         Dim cgSbjFilePath As String
 
         Dim ecfFolder As String
-        ecfFolder = Path.Combine(CG_APP_WORK_PATH, "Gallery")
+        ecfFolder = Path.Combine(CG_APP_WORK_PATH, CG_GALLERY_DIR_NAME)
         If Not cg_ecfPath = "" Then
             cgSbjFileName = Path.Combine(ecfFolder, cg_ecfPath.Substring((cg_ecfPath.LastIndexOf("\") + 1)))
             File.Copy(cg_ecfPath, cgSbjFileName, True)
@@ -588,10 +588,10 @@ Public Class frmCreateDistributionFile
                 File.SetAttributes(cgSbjFileName, cgFileAttributes Xor FileAttributes.Hidden)
             End If
 
-            sbjCount = getPrivateProfile("Subjects", "Count", vbNullChar, cgSbjFileName)
+            sbjCount = getPrivateProfile(CG_GARTEDOR_ECF_SUBJECT, CG_GARTEDOR_ECF_SUBJECT_COUNT, vbNullChar, cgSbjFileName)
             cg_subjectCount = CInt(sbjCount)
             For cg_Subjects_loop As Integer = 0 To cg_subjectCount - 1
-                cgSbjFilePath = getPrivateProfile("Subjects", CStr(cg_Subjects_loop), vbNullChar, cgSbjFileName)
+                cgSbjFilePath = getPrivateProfile(CG_GARTEDOR_ECF_SUBJECT, CStr(cg_Subjects_loop), vbNullChar, cgSbjFileName)
                 If cgSbjFilePath.IndexOf(".") = 0 Then
                     cgSbjFilePath = cgSbjFilePath.Substring(1)
                 End If
@@ -613,7 +613,7 @@ Public Class frmCreateDistributionFile
             If Not IsNothing(cgBarCodes) Then
                 For indexer As Integer = 0 To cgBarCodes.Length - 1
                     ReDim Preserve cgByrFilePaths(indexer)
-                    cgSbjFileWork = getPrivateProfile(cgBarCodes(indexer), "Path", vbNullChar, cgSbjFileName)
+                    cgSbjFileWork = getPrivateProfile(cgBarCodes(indexer), CG_GARTEDOR_ECF_SUBJECT_PATH, vbNullChar, cgSbjFileName)
 
                     ' A rooted Path keeps only its file name. A relative Path is resolved against
                     ' the source collection's folder, not the copy's folder. For example,
@@ -656,7 +656,7 @@ Public Class frmCreateDistributionFile
                         File.Copy(cgSbjFileWork, cgSbjFilePathSolidified, True)
 
                         '定義ファイルの書き換え
-                        If WritePrivateProfileString(cgBarCodes(indexer), "Path", (New FileInfo(cgSbjFilePathSolidified)).Name, cgSbjFileName) = 0 Then
+                        If WritePrivateProfileString(cgBarCodes(indexer), CG_GARTEDOR_ECF_SUBJECT_PATH, (New FileInfo(cgSbjFilePathSolidified)).Name, cgSbjFileName) = 0 Then
                             clsLogger.getInstance.WriteLog("ECFファイルの更新に失敗しました。", clsLogger.logMode._warning)
                             MsgBox("コレクションファイル(.ECF)の更新に失敗しました。", MsgBoxStyle.OkOnly, CG_DIALOG_TITLE_ERROR)
                             Throw New System.Exception("ECFファイルの更新に失敗しました。")

@@ -78,7 +78,7 @@ Public Class frmImportDistributionFile
             Else
                 ' Typed paths are checked here, because the dialog filter only limits files chosen
                 ' through the dialog.
-                If Not Path.GetExtension(txtDistributionFilePath.Text).ToLower.Equals(".igb") Then
+                If Not Path.GetExtension(txtDistributionFilePath.Text).ToLower.Equals(CG_COMPRESS_FILE_EXTENSION) Then
                     MsgBox("指定されたファイルは配布ファイルではありません。配布ファイルを指定してください。", MsgBoxStyle.OkOnly, CG_DIALOG_TITLE_WARNING)
                     ' The Finally block still runs and re-enables the form.
                     Exit Sub
@@ -250,7 +250,7 @@ Public Class frmImportDistributionFile
                 End If
             Next
         End Using
-        clsAccessMdb.connect(IO.Path.Combine(IO.Path.Combine(CG_APP_WORK_PATH, "ConfigData"), "definition.mdb"))
+        clsAccessMdb.connect(IO.Path.Combine(IO.Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME), CG_DEFINITION_FILE))
         ' Only the first returned row is used.
         objReader = clsAccessMdb.executeQuery("select value3 from subcode where subcode = '1020'")
         ' With no row, txtProductVersion keeps whatever it showed before.

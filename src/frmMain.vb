@@ -46,7 +46,7 @@ Public Class frmMain
 
         Dim ro As New ReadOptions
         'インストール日時をレジストリから取得する
-        regInstallDate = modRegistryAccess.GetStringValue(regRoot._HKEY_LOCAL_MACHINE, "SOFTWARE\garteDor\ProDMAdmin", "InstallDate")
+        regInstallDate = modRegistryAccess.GetStringValue(regRoot._HKEY_LOCAL_MACHINE, CG_REG_INSTALL_SETTING, CG_REG_INSTALL_DATE)
         ' An empty value becomes "0" so CLng can parse it. On a first run both stamps are 0, and 0
         ' >= 0 forces extraction.
         If String.Empty.Equals(regInstallDate) Then
@@ -61,7 +61,7 @@ Public Class frmMain
         If String.Empty.Equals(saveInstallDate) Then
             saveInstallDate = "0"
         End If
-        If CLng(regInstallDate) >= CLng(saveInstallDate) Or File.Exists(Path.Combine(modConst.CG_APP_CONF_PATH, "definition.mdb")) = False Then
+        If CLng(regInstallDate) >= CLng(saveInstallDate) Or File.Exists(Path.Combine(modConst.CG_APP_CONF_PATH, CG_DEFINITION_FILE)) = False Then
             '現存しているファイルを一旦削除
             CleanDirectory(modConst.CG_APP_CONF_PATH)
             ' Entry names in the archive are read with the system ANSI code page rather than
@@ -71,7 +71,7 @@ Public Class frmMain
             Using zip As ZipFile = ZipFile.Read(modConst.CG_APP_SYSTEM_DEFAULT_IGB_FILE, ro)
                 ' Takes only the entries under ConfigData and writes them below the application
                 ' folder, keeping their folder layout.
-                zip.ExtractSelectedEntries("*.*", "ConfigData", modConst.CG_APP_PATH)
+                zip.ExtractSelectedEntries("*.*", CG_CONFIG_DIR_NAME, modConst.CG_APP_PATH)
             End Using
             '初回取込日時を "yyyyMMddHHmmss" で更新し、終了
             SaveSetting(Application.ProductName, Me.Name, "FirstImportDate", Now.ToString("yyyyMMddHHmmss"))

@@ -4,7 +4,7 @@ Module modConst
 
     Public Const CG_CONFIG_DIR_NAME As String = "ConfigData"
     Public Const CG_TEMPLATE_DIR_NAME As String = "Template"
-    Public Const CG_PALETTE_DIR_NAME As String = "Gallery"
+    Public Const CG_GALLERY_DIR_NAME As String = "Gallery"
     ''' <summary>
     ''' Includes the leading dot, so append it directly to a file name.
     ''' </summary>
@@ -12,13 +12,13 @@ Module modConst
     Public Const CG_DISTRIBUTION_INFO_FILE As String = "distributionInfo.xml"
     Public Const CG_DEFINITION_FILE As String = "definition.mdb"
     Public Const CG_DISTRIBUTION_TAG_ROOT As String = "ProDM_CONFIG"
-    Public Const CG_DISTRIUTION_TAG_VERSION As String = "version"
-    Public Const CG_DISTRIUTION_TAG_CREATE_DATE As String = "createdate"
-    Public Const CG_DISTRIUTION_TAG_CREATOR As String = "creator"
-    Public Const CG_DISTRIUTION_TAG_COMMENT As String = "comment"
-    Public Const CG_DISTRIUTION_TAG_CONFIGDATA As String = "configdata"
-    Public Const CG_DISTRIUTION_TAG_TEMPLATE As String = "template"
-    Public Const CG_DISTRIUTION_TAG_GALLERY As String = "gallery"
+    Public Const CG_DISTRIBUTION_TAG_VERSION As String = "version"
+    Public Const CG_DISTRIBUTION_TAG_CREATE_DATE As String = "createdate"
+    Public Const CG_DISTRIBUTION_TAG_CREATOR As String = "creator"
+    Public Const CG_DISTRIBUTION_TAG_COMMENT As String = "comment"
+    Public Const CG_DISTRIBUTION_TAG_CONFIGDATA As String = "configdata"
+    Public Const CG_DISTRIBUTION_TAG_TEMPLATE As String = "template"
+    Public Const CG_DISTRIBUTION_TAG_GALLERY As String = "gallery"
     Friend Const CG_GARTEDOR_ECF_SUBJECT As String = "Subjects"
     Friend Const CG_GARTEDOR_ECF_SUBJECT_COUNT As String = "Count"
     Friend Const CG_GARTEDOR_ECF_SUBJECT_PATH As String = "Path"
@@ -49,7 +49,7 @@ Module modConst
         Get
             ' Reads the field directly and gives the same result as going through CG_APP_PATH. For
             ' example, C:\X becomes C:\X\ConfigData.
-            Return _CG_APP_PATH & "\ConfigData"
+            Return _CG_APP_PATH & "\" & CG_CONFIG_DIR_NAME
         End Get
     End Property
     Public ReadOnly Property CG_APP_HISTORY_PATH() As String
