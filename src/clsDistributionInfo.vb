@@ -16,14 +16,11 @@ Public Class clsDistributionInfo
     Public Sub New(ByVal p_str_filePath As String)
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
         Dim xmlDoc As XmlDocument
-        Dim targetFolder As String = ""
         If File.Exists(p_str_filePath) Then
 
             xmlDoc = xmlUtil.GetXmlDocument(p_str_filePath)
             zSetVersion(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_VERSION)(0))
-            ' targetFolder holds the createdate text and is passed straight to zSetCreateDate.
-            targetFolder = xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CREATE_DATE)(0)
-            zSetCreateDate(targetFolder)
+            zSetCreateDate(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CREATE_DATE)(0))
             zSetCreator(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_CREATOR)(0))
             zSetComment(xmlUtil.GetElementValues(xmlDoc, CG_DISTRIBUTION_TAG_COMMENT)(0))
             ' The configdata element supplies DistributionFolder.

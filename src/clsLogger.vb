@@ -140,7 +140,7 @@ Public Class clsLogger
 
         Finally
             If (_stream_writer IsNot Nothing) Then
-                DirectCast(_stream_writer, IDisposable).Dispose()
+                _stream_writer.Dispose()
             End If
 
         End Try
@@ -153,7 +153,7 @@ Public Class clsLogger
 
         Finally
             If (_stream_errWriter IsNot Nothing) Then
-                DirectCast(_stream_errWriter, IDisposable).Dispose()
+                _stream_errWriter.Dispose()
             End If
 
         End Try

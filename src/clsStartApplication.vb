@@ -64,7 +64,7 @@ Public Class clsStartApplication
 
 
         If Not ex Is Nothing Then
-            Throw CType(e.ExceptionObject, Exception)
+            Throw ex
         End If
 
     End Sub

@@ -555,17 +555,11 @@ Public Class frmDataDefinition
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
 
         Dim i As Integer
-        Dim j As Integer
-        Dim countChecked As Integer
         Dim tmp_arr_exclution As ArrayList
-        Dim tmp_int_tmp As Integer
         Dim tmp_str_tmp As String
         Dim tmp_str_exclution As String
         Dim tmp_int_displayOrder As Integer
-        Dim tmp_str_inputcondition As String
-        Dim tmp_str_format As String
         Dim tmp_int_length As Integer
-        Dim tmp_str_customdata As String
         Dim tmp_int_from, tmp_int_to As Long
         Dim isOk As Boolean = False
 
@@ -577,7 +571,7 @@ Public Class frmDataDefinition
 
         ' Only the number format is checked here. MaxLength 4 on the box bounds the digits.
         If txtDisplayOrder.Enabled Then
-            tmp_int_displayOrder = CInt(0)
+            tmp_int_displayOrder = 0
             If Not Integer.TryParse(txtDisplayOrder.Text, tmp_int_displayOrder) Then
                 MsgBox("表示順の値が不正です。" & vbCrLf & "表示順には0～9999までの数値を入力してください。", MsgBoxStyle.Exclamation, CG_DIALOG_TITLE_WARNING)
                 Return False
@@ -644,7 +638,6 @@ Public Class frmDataDefinition
 
         '「入力必須」「登録時重複除外」及び「数値入力」との選択を除き単一のみだが
         '上記以外で複数チェックされていればエラーとする
-        tmp_int_tmp = 0
         tmp_arr_exclution = New ArrayList()
         tmp_str_exclution = ""
         'chlでチェックされていれば入力数をカウントアップする

@@ -124,7 +124,7 @@ Public Class frmDataMaintenance
             While dr_tbl.Read
                 ' int_keep_shape starts at 0, and a new shape node is started each time shape.id
                 ' changes. This depends on the ORDER BY keeping all rows of one shape together.
-                If int_keep_shape <> CInt(dr_tbl.GetInt32(dr_tbl.GetOrdinal("shape.id"))) Then
+                If int_keep_shape <> dr_tbl.GetInt32(dr_tbl.GetOrdinal("shape.id")) Then
                     ' The shape node uses its list display name when one exists, otherwise the
                     ' shape name, which covers the 'Diagram' shape.
                     If IsDBNull(dr_tbl.Item("ListDispName")) Then
@@ -142,7 +142,7 @@ Public Class frmDataMaintenance
                     nd_shape.Tag = cls_shape
                 End If
                 cls_item = New clsItem
-                cls_item.TYPE = CInt(dr_tbl.GetInt32(dr_tbl.GetOrdinal("Type")))
+                cls_item.TYPE = dr_tbl.GetInt32(dr_tbl.GetOrdinal("Type"))
                 cls_item.ShapeID = dr_tbl.GetInt32(dr_tbl.GetOrdinal("shape.id"))
                 cls_item.ID = dr_tbl.GetInt32(dr_tbl.GetOrdinal("item.id"))
                 If Not IsDBNull(dr_tbl.Item("item.name")) Then

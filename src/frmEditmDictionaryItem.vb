@@ -85,7 +85,6 @@ Public Class frmEditmDictionaryItem
         Dim l_str_sql As String
         Dim l_row As System.Data.DataRow
         Dim l_dtItem As New System.Data.DataTable
-        Dim l_arrValue As New System.Collections.ArrayList
         Dim l_flag As Boolean = False
 
         l_str_sql = " select dispname,id from item " _

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Data.OleDb
 Public Class frmExcelMaintenance
 
-    Dim _event_flag As Object = False
+    Dim _event_flag As Boolean = False
 
     Private Sub frmExcelMaintenance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

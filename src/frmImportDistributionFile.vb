@@ -58,11 +58,9 @@ Public Class frmImportDistributionFile
     '---------------------------------------------------------------------------------------
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         clsLogger.getInstance().WriteLog(clsLogger.logMode._start)
-        Dim objDocLoad As XmlDocument
         Dim clsDistribution As clsDistributionFile = Nothing
         Try
             Me.Enabled = False
-            objDocLoad = New XmlDocument
 
             ' Case-insensitive match for the "default" text written by the default button, which
             ' selects the built-in package instead of a file path.

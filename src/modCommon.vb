@@ -140,8 +140,6 @@ Module modCommon
         Dim l_str_query As String
         Dim l_dt_table As New DataTable
         Dim l_dr_addRow As DataRow
-        Dim l_int_id As Integer
-        Dim l_str_name As String
 
         ' Only rows not flagged as deleted are read, in their display order.
         l_str_query = "select * from purpose where DeleteFlag = 0 order by displayOrder"
@@ -153,8 +151,6 @@ Module modCommon
         Using rd As OleDb.OleDbDataReader = dbAccess.executeQuery(l_str_query)
             Do While rd.Read
                 l_dr_addRow = l_dt_table.NewRow
-                l_int_id = rd.GetInt32(rd.GetOrdinal("ID"))
-                l_str_name = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dr_addRow.Item("ID") = rd.GetInt32(rd.GetOrdinal("ID"))
                 l_dr_addRow.Item("NAME") = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dt_table.Rows.Add(l_dr_addRow)
@@ -177,8 +173,6 @@ Module modCommon
         Dim l_str_query As String
         Dim l_dt_table As New DataTable
         Dim l_dr_addRow As DataRow
-        Dim l_int_id As Integer
-        Dim l_str_name As String
 
         ' There is no filter or order here, so every row is listed in whatever order the provider
         ' returns.
@@ -190,8 +184,6 @@ Module modCommon
         Using rd As OleDb.OleDbDataReader = dbAccess.executeQuery(l_str_query)
             Do While rd.Read
                 l_dr_addRow = l_dt_table.NewRow
-                l_int_id = rd.GetInt32(rd.GetOrdinal("ID"))
-                l_str_name = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dr_addRow.Item("ID") = rd.GetInt32(rd.GetOrdinal("ID"))
                 l_dr_addRow.Item("NAME") = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dt_table.Rows.Add(l_dr_addRow)
@@ -213,8 +205,6 @@ Module modCommon
         Dim l_str_query As String
         Dim l_dt_table As New DataTable
         Dim l_dr_addRow As DataRow
-        Dim l_int_id As Integer
-        Dim l_str_name As String
         Dim l_int_purposeId As Integer
         Dim l_int_diagramID As Integer
 
@@ -242,8 +232,6 @@ Module modCommon
         Using rd As OleDb.OleDbDataReader = dbAccess.executeQuery(l_str_query)
             Do While rd.Read
                 l_dr_addRow = l_dt_table.NewRow
-                l_int_id = rd.GetInt32(rd.GetOrdinal("ID"))
-                l_str_name = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dr_addRow.Item("ID") = rd.GetInt32(rd.GetOrdinal("ID"))
                 l_dr_addRow.Item("NAME") = rd.GetString(rd.GetOrdinal("NAME"))
                 l_dt_table.Rows.Add(l_dr_addRow)
@@ -298,7 +286,7 @@ Module modCommon
         ' missing or empty value leaves the control's text unchanged.
         l_str_setting = GetSetting(p_str_appNm, p_str_sectionNm, p_str_key, "")
         If l_str_setting <> "" Then
-            p_dia_control.Text = GetSetting(p_str_appNm, p_str_sectionNm, p_str_key, "")
+            p_dia_control.Text = l_str_setting
         End If
         clsLogger.getInstance.WriteLog(clsLogger.logMode._end)
     End Sub
