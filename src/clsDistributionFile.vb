@@ -70,7 +70,7 @@ Public Class clsDistributionFile
     Friend Function Load() As Boolean
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
 
-        Dim myZip As Ionic.Zip.ZipEntry
+        Dim zipEntry As Ionic.Zip.ZipEntry
         Dim readOptions As New Ionic.Zip.ReadOptions
         Dim result As Boolean = False
         ' Nothing is extracted or replaced if any target file is open.
@@ -79,14 +79,14 @@ Public Class clsDistributionFile
             Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(_fileName, readOptions)
                 CleanDirectory(CG_APP_WORK_PATH)
                 zip.ExtractExistingFile = Ionic.Zip.ExtractExistingFileAction.OverwriteSilently
-                For Each myZip In zip
+                For Each zipEntry In zip
                     ' Case-insensitive prefix test on the first 11 characters, so
                     ' "ConfigData/a.xml" and "configdata/a.xml" both match.
-                    If LCase(Left(myZip.FileName, Len("configData/"))).Equals("configdata/") Then
+                    If LCase(Left(zipEntry.FileName, Len("configData/"))).Equals("configdata/") Then
                         ' Entries whose path resolves outside the work folder, for example through
                         ' "..", are skipped.
-                        If zIsInsideDirectory(CG_APP_WORK_PATH, myZip.FileName) Then
-                            myZip.Extract(CG_APP_WORK_PATH)
+                        If zIsInsideDirectory(CG_APP_WORK_PATH, zipEntry.FileName) Then
+                            zipEntry.Extract(CG_APP_WORK_PATH)
                         End If
                     End If
                 Next
@@ -123,17 +123,17 @@ Public Class clsDistributionFile
 
     Private Function zCanLoad() As Boolean
         clsLogger.getInstance.WriteLog(clsLogger.logMode._start)
-        Dim myZip As Ionic.Zip.ZipEntry
+        Dim zipEntry As Ionic.Zip.ZipEntry
         Dim targetPath As String
         Dim readOptions As New Ionic.Zip.ReadOptions
         Dim result As Boolean = True
         readOptions.Encoding = Text.Encoding.Default
         Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(_fileName, readOptions)
-            For Each myZip In zip
-                If LCase(Left(myZip.FileName, Len("configData/"))).Equals("configdata/") Then
+            For Each zipEntry In zip
+                If LCase(Left(zipEntry.FileName, Len("configData/"))).Equals("configdata/") Then
                     ' Target paths are resolved under CG_APP_PATH, for example "configData/a.xml"
                     ' becomes CG_APP_PATH\configData\a.xml.
-                    targetPath = System.IO.Path.Combine(CG_APP_PATH, Replace(myZip.FileName, "/", System.IO.Path.DirectorySeparatorChar))
+                    targetPath = System.IO.Path.Combine(CG_APP_PATH, Replace(zipEntry.FileName, "/", System.IO.Path.DirectorySeparatorChar))
                     'This program updates distributionInfo.xml and the config files.
                     'If a file is opened by Windows Explorer, the distribution file can not be imported.
                     If IsOpen(targetPath) Then

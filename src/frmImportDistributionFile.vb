@@ -222,10 +222,10 @@ Public Class frmImportDistributionFile
     '---------------------------------------------------------------------------------------
     Private Sub zSetProductVersion(ByVal p_str_igbPath As String)
         clsLogger.getInstance().WriteLog(clsLogger.logMode._start)
-        Dim clsAccessMdb As clsAccessMDB
+        Dim objAccessMdb As clsAccessMDB
         Dim objReader As OleDbDataReader
         Dim objOptions As ReadOptions = New ReadOptions
-        clsAccessMdb = New clsAccessMDB
+        objAccessMdb = New clsAccessMDB
 
         ' create config data work directory
         CleanDirectory(CG_APP_WORK_PATH)
@@ -248,9 +248,9 @@ Public Class frmImportDistributionFile
                 End If
             Next
         End Using
-        clsAccessMdb.connect(IO.Path.Combine(IO.Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME), CG_DEFINITION_FILE))
+        objAccessMdb.connect(IO.Path.Combine(IO.Path.Combine(CG_APP_WORK_PATH, CG_CONFIG_DIR_NAME), CG_DEFINITION_FILE))
         ' Only the first returned row is used.
-        objReader = clsAccessMdb.executeQuery("select value3 from subcode where subcode = '1020'")
+        objReader = objAccessMdb.executeQuery("select value3 from subcode where subcode = '1020'")
         ' With no row, txtProductVersion keeps whatever it showed before.
         If objReader.HasRows Then
             If objReader.Read() Then
@@ -264,7 +264,7 @@ Public Class frmImportDistributionFile
         If "2.1.7".Equals(txtVersion.Text) And "1.3.0".Equals(txtProductVersion.Text) Then
             txtVersion.Text = "3.0.0"
         End If
-        clsAccessMdb.close()
+        objAccessMdb.close()
         clsLogger.getInstance().WriteLog(clsLogger.logMode._end)
     End Sub
 End Class
